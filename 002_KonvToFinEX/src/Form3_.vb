@@ -37,7 +37,7 @@ Public Class Form3_
         Me.Hide()
     End Sub
     Private Sub _Sonst_HelpButtonClicked(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        showPDF.Hilfe(Me.helpID)
+        showPDF.showHelp(Me.helpID)
     End Sub
     Private Sub Form3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Trace.ShowX("form3._Load()")
@@ -146,7 +146,7 @@ Public Class Form3_
         End Try
 
         If fsTools.savePDF(pdfFile, Me.fs, 0, True, True) = True Then
-            showPDF.Jetzt(pdfFile)
+            cProg.showPdf(pdfFile)
         End If
     End Sub
 

@@ -284,7 +284,7 @@ Public Class Form3b
     End Try
     ' The PDF is shown only if it was written.
     If savePDF(logfile, fs, 0, True, True) Then
-      showPDF.Jetzt(logfile)
+      cProg.showPdf(logfile)
     End If
   End Sub
 End Class

@@ -273,7 +273,7 @@ weiter:
 
 
         Catch ex As Exception
-            isError.internal(True, 0, CInt("Absturz im Farbsystem"), "PelneLin.Farbe2.setFarbe_Form1()", ex)
+            isError.internal(True, 0, "Absturz im Farbsystem", "PelneLin.Farbe2.setFarbe_Form1()", ex)
         End Try
 
     End Sub
@@ -319,7 +319,7 @@ weiter:
             Form1_MenuButton_BC_disabled = setFarbe(6, auswahlFarben_disabled(OS_Id))
 
         Catch ex As Exception
-            isError.internal(True, 0, CInt("Absturz im Farbsystem"), "PelneLin.Farbe2.setFarbe_Form1_MenuButton()", ex)
+            isError.internal(True, 0, "Absturz im Farbsystem", "PelneLin.Farbe2.setFarbe_Form1_MenuButton()", ex)
         End Try
 
     End Sub
@@ -376,7 +376,7 @@ weiter:
 
 
         Catch ex As Exception
-            isError.internal(True, 0, CInt("Absturz im Farbsystem"), _
+            isError.internal(True, 0, "Absturz im Farbsystem", _
                              "PelneLin.Farbe2.setFarbe_Form1_DatenButton()", ex)
         End Try
 

@@ -1,6 +1,9 @@
 ''' <summary>
-''' The designer part makes this a Form that only sets its caption.
+''' The designer part makes this a Form that only sets its caption. StartEx opens a document in
+''' the system's viewer.
 ''' </summary>
-Friend Class clsProcessEx
-
+Public Class clsProcessEx
+    Public Sub StartEx(ByVal datei As String)
+        Process.Start(datei)
+    End Sub
 End Class

@@ -1,0 +1,2 @@
+' PelneLin's isError reports through Logbuch.intErr with its show flag.
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("PelneLin")>
