@@ -262,7 +262,7 @@ Public Class Form3b
       tiTo = Nothing
 
     Catch ex As Exception
-      intErr(1, "Form3b.ladeMwstTabelle()", ex)
+      cMBox.intErr(1, "Form3b.ladeMwstTabelle()", ex)
     End Try
 
   End Sub
@@ -283,7 +283,7 @@ Public Class Form3b
     Catch
     End Try
     ' The PDF is shown only if it was written.
-    If savePDF(logfile, fs, 0, True, True) Then
+    If fsTools.savePDF(logfile, fs, 0, True, True) Then
       cProg.showPdf(logfile)
     End If
   End Sub

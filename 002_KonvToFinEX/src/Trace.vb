@@ -132,14 +132,14 @@ Public Class Trace
     Public Overloads Sub ShowXTimeStart(ByVal s As String)
         ' Timer is seconds since midnight; CInt rounds it to whole seconds, e.g. 3661.4 becomes
         ' 3661.
-        isTime = CInt(Timer)
+        isTime = CInt(DateAndTime.Timer)
 
         s = s + ", ..Start:" & vbTab & isTime
         toListbox(s)
     End Sub
 
     Public Overloads Sub ShowXTimeIs(ByVal s As String)
-        Dim itimeIS As Integer = CInt(Timer)
+        Dim itimeIS As Integer = CInt(DateAndTime.Timer)
         ' Counted from the last ShowXTimeStart; without one, isTime is still 0 and the difference
         ' equals the seconds since midnight.
         s = s + ", ..jetzt: " & itimeIS & vbTab & "sec: " & itimeIS - isTime
@@ -152,7 +152,7 @@ Public Class Trace
     End Sub
 
     Public Overloads Sub ShowXTimeEnde(ByVal s As String)
-        Dim itimeEnde As Integer = CInt(Timer)
+        Dim itimeEnde As Integer = CInt(DateAndTime.Timer)
         s = s + ", ..Ende: " & itimeEnde & vbTab & "sec: " & itimeEnde - isTime
         With TextBox1
             .Text = .Text + s + vbNewLine

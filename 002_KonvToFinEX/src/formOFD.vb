@@ -134,7 +134,7 @@ Public Class FormOFD
             End With
             fsTools.LadeSheetSkin(fs.Sheets(0), 1)
             With fs.Sheets
-                fsTools.ResizeNotAllowed(.Item(0), True)
+                fsTools.ResizeNotAllowed(.Item(0), True, True)
             End With
             With sheetKopf
                 .RowCount = 100
@@ -153,7 +153,7 @@ Public Class FormOFD
                 Next
             End With
             fsTools.LadeSheetSkin(sheetKopf, 1)
-            fsTools.ResizeNotAllowed(sheetKopf, True)
+            fsTools.ResizeNotAllowed(sheetKopf, True, True)
             With fs
                 .VerticalScrollBar.Buttons = v1
                 .TabStripRatio = 0.6

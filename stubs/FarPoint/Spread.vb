@@ -123,7 +123,8 @@ Namespace FarPoint.Win.Spread
         Public Property Font As Font
         Public Property ForeColor As Color = Color.Empty
         Public Property BackColor As Color = Color.Empty
-        Public Property HorizontalAlignment As StringAlignment = StringAlignment.Center
+        Public Property HorizontalAlign As CellHorizontalAlignment = CellHorizontalAlignment.Center
+        Public Property VerticalAlign As CellVerticalAlignment = CellVerticalAlignment.Center
         Public Property Height As Integer = 20
     End Class
 
