@@ -757,6 +757,74 @@ Public Class FormOFD
 
 
     ''' <summary>
+    ''' The first line of a receipt (5102): the position count starts again at 1, then as art_5102,
+    ''' on the class fields vArr and nArr.
+    ''' </summary>
+    Private Sub art_5102_(ByVal row As Integer)
+        posNr = 0
+        art_5102(row, vArr, nArr)
+    End Sub
+
+    ''' <summary>
+    ''' A sold line: Feld1 article number to ART_NR, Feld2 text to POSTEXT, Feld3 quantity to MENGE,
+    ''' Feld4 unit price to STK_BR, Feld5 line amount to GES_BR, Feld6 VAT rate number to ST_PROZ
+    ''' (through setTaxWert). EINHEIT is "Stk", P_RAB_BR "0,00", BON_POS counts the lines of the
+    ''' receipt. Amounts left empty stay "0,00".
+    ''' </summary>
+    Private Sub art_5102(ByVal row As Integer, ByVal vArr(,) As Object, ByRef nArr(,) As Object)
+        nullPosition(nArr)
+        Try
+            posNr += 1
+            nArr(0, BON_POS) = posNr.ToString
+            nArr(0, ART_NR) = vArr(0, Feld1)
+            nArr(0, POSTEXT) = vArr(0, Feld2)
+            nArr(0, MENGE) = vArr(0, Feld3)
+            nArr(0, EINHEIT) = "Stk"
+            If Not String.IsNullOrEmpty(vArr(0, Feld4)) Then nArr(0, STK_BR) = vArr(0, Feld4)
+            If Not String.IsNullOrEmpty(vArr(0, Feld5)) Then nArr(0, GES_BR) = vArr(0, Feld5)
+            setTaxWert(vArr(0, Feld6), nArr(0, ST_PROZ))
+        Catch ex As Exception
+            toFehlerSheet(row, vArr)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A cancelled line (5105): mapped as art_5102, and P_STORN "x" makes it a cancellation line.
+    ''' </summary>
+    Private Sub art_5105(ByVal row As Integer, ByVal vArr(,) As Object, ByRef nArr(,) As Object)
+        art_5102(row, vArr, nArr)
+        nArr(0, P_STORN) = "x"
+    End Sub
+
+    ''' <summary>
+    ''' A cancelled amount (5106): Feld1 text to POSTEXT, Feld2 amount to GES_BR, Feld3 VAT rate
+    ''' number to ST_PROZ; P_STORN "x", BON_POS counts on.
+    ''' </summary>
+    Private Sub art_5106(ByVal row As Integer, ByVal vArr(,) As Object, ByRef nArr(,) As Object)
+        nullPosition(nArr)
+        Try
+            posNr += 1
+            nArr(0, BON_POS) = posNr.ToString
+            nArr(0, POSTEXT) = vArr(0, Feld1)
+            If Not String.IsNullOrEmpty(vArr(0, Feld2)) Then nArr(0, GES_BR) = vArr(0, Feld2)
+            setTaxWert(vArr(0, Feld3), nArr(0, ST_PROZ))
+            nArr(0, P_STORN) = "x"
+        Catch ex As Exception
+            toFehlerSheet(row, vArr)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The amount columns of a line row start as "0,00", as nullUmsatz does for the head rows.
+    ''' </summary>
+    Private Sub nullPosition(ByRef nArr(,) As Object)
+        nArr(0, STK_BR) = "0,00"
+        nArr(0, GES_BR) = "0,00"
+        nArr(0, P_RAB_BR) = "0,00"
+    End Sub
+    Private posNr As Integer = 0
+
+    ''' <summary>
     ''' Only "52" gives TRAINING; every other first code, unknown ones included, gives NORMAL.
     ''' </summary>
     Private Function setBonTyp(ByVal p1 As String) As String
