@@ -19,8 +19,7 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub Logbuch_schreibtZeileUndSchweigtMitNoEintrag()
-        Dim datei As String = Path.GetTempFileName
-        File.Delete(datei)
+        Dim datei As String = Path.Combine(NeuerOrdner("log"), "_program.log")
         Logbuch.logFullName = datei
         Logbuch.set(Logbuch.Bereich.Fehler1, 5, "Text")
         Assert.EndsWith(" | 08, 005 | Text" & vbNewLine, File.ReadAllText(datei))
@@ -29,6 +28,7 @@ Public Class ToolsTests
             Logbuch.set(Logbuch.Bereich.Fehler1, 6, "weg")
         Finally
             Logbuch.noEintrag = False
+            Logbuch.logFullName = Path.Combine(Temp, "_program.log")
         End Try
         Assert.DoesNotContain("weg", File.ReadAllText(datei))
     End Sub
@@ -40,7 +40,7 @@ Public Class ToolsTests
     <Fact>
     Public Sub BytesStr_kapptAnzahlUndErsetztSteuerzeichen()
         Dim b() As Byte = System.Text.Encoding.ASCII.GetBytes("ABCDEFGH" & vbTab & "J")
-        Logbuch.errFullName = Path.GetTempFileName
+        Vorbereiten()
         Using boxen As New Boxen
             Assert.Equal("?J", Konv.Byte.Bytes_Str(b, 8, 5))
             Assert.Contains("ID ..", boxen.Alle)

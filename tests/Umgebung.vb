@@ -1,9 +1,8 @@
 Imports System.IO
 
 ''' <summary>
-''' Sets the program's paths once for all tests, as the main window does at start: PelneLin's
-''' paths under the test folder (which holds the shipped vorlagen), the message table loaded, and
-''' the log files in a temporary folder.
+''' Prepares all tests once: the log files go to a temporary folder, then the main window starts
+''' from the test folder, which holds the shipped vorlagen (paths, message table).
 ''' </summary>
 Friend Module Umgebung
     Private bereit As Boolean = False
@@ -15,8 +14,7 @@ Friend Module Umgebung
         Directory.CreateDirectory(Temp)
         Logbuch.logFullName = Path.Combine(Temp, "_program.log")
         Logbuch.errFullName = Path.Combine(Temp, "_intErr.log")
-        PelneLin.Pfade.setProg(Application.StartupPath & "\")
-        PelneLin.MBox.Start()
+        Dim start As KonvToFinEX.Form1 = Haupt
     End Sub
 
     ''' <summary>

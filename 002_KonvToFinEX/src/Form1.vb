@@ -101,7 +101,11 @@ Public Class Form1
         Else
             cAktion.EinLesen_mBox(sheet)
         End If
-        If cAktion.Einlesen_OK Then cAktion.Einlesen_SheetInfo()
+        If Not cAktion.Einlesen_OK Then Exit Sub
+        cAktion.Einlesen_SheetInfo()
+        ' The text export takes the journal rows from Erste_Satz to LetzteSatz.
+        cProg.Kasse.Tabelle.Erste_Satz = 0
+        cProg.Kasse.Tabelle.LetzteSatz = sheet.GetLastNonEmptyRow(NonEmptyItemFlag.Data)
     End Sub
 
     ''' <summary>
@@ -155,6 +159,9 @@ Public Class Form1
     Private Sub btn_Export_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Export.Click
         lb_ExportPfad.Text = cProg.Kasse.Pfad.Export
         Form3b.Start(True)
+        ' Under Mono a modal dialog that ends by Hide (as the export's save does) leaves this
+        ' window disabled.
+        Enabled = True
     End Sub
 
     Private Sub btn_TextExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_TextExport.Click

@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Text
+
+''' <summary>
+''' The program as a user has it: the main window started once (its start checks and switches
+''' run), and a small journal written in the register's format.
+''' </summary>
+Friend Module Programm
+    Friend ReadOnly Property Haupt As KonvToFinEX.Form1
+        Get
+            Dim f As KonvToFinEX.Form1 = KonvToFinEX.My.MyProject.Forms.Form1
+            If Not f.Visible Then
+                Using New Boxen
+                    f.Show()
+                End Using
+            End If
+            Return f
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' One record: P1 and P2 bytes, the fields separated by tabs, a 0 byte.
+    ''' </summary>
+    Private Function Satz(ByVal p1 As Byte, ByVal p2 As Byte, ByVal ParamArray felder() As String) As Byte()
+        Return {p1, p2}.Concat(Encoding.ASCII.GetBytes(String.Join(vbTab, felder))).Concat({CByte(0)}).ToArray
+    End Function
+
+    ''' <summary>
+    ''' A journal of register model 06, box BOX000000000001: the header (FF F1), a receipt of
+    ''' 01.12.2026 (51FF) with one line (5102), a cancelled line (5105), a VAT line (5107), a payment
+    ''' (510F) and an unknown code (5199), a program record (0105) and a report (8001).
+    ''' </summary>
+    Friend Function Journal(ByVal ordner As String) As String
+        Dim datei As String = Path.Combine(ordner, "EjALL.dat")
+        Dim b As New List(Of Byte)
+        b.AddRange(Satz(&HFF, &HF1, "20261201", "1200", "BOX000000000001X", "06ECR00000000001"))
+        b.AddRange(Satz(&H51, &HFF, "20261201", "1230", "0001", "01", "07", "", "S"))
+        b.AddRange(Satz(&H51, &H2, "4711", "Brot", "1", "2,50", "2,50", "1", "S"))
+        b.AddRange(Satz(&H51, &H5, "4712", "Milch", "1", "1,00", "1,00", "2", "S"))
+        b.AddRange(Satz(&H51, &H7, "1", "", "0,40", "2,50", "19,000", "", "S"))
+        b.AddRange(Satz(&H51, &HF, "", "BAR", "2,50", "", "", "", "S"))
+        b.AddRange(Satz(&H51, &H99, "unbekannt", "", "", "", "", "", "S"))
+        b.AddRange(Satz(&H1, &H5, "20261201", "PGM", "", "", "", "", ""))
+        b.AddRange(Satz(&H80, &H1, "20261201", "Z-Bericht", "", "", "", "", ""))
+        File.WriteAllBytes(datei, b.ToArray)
+        Return datei
+    End Function
+
+    ''' <summary>
+    ''' Reads the journal as the main window's read button does, for a box register in file mode,
+    ''' into a new data root.
+    ''' </summary>
+    Friend Function Einlesen() As String
+        Dim f As KonvToFinEX.Form1 = Haupt
+        Dim root As String = NeuerOrdner("daten")
+        KonvToFinEX.cProg.Pfad.DatenRoot = root & "\"
+        KonvToFinEX.cProg.Schalter.fromEJ_File = True
+        KonvToFinEX.cProg.Kasse.fromEjALL_File = Journal(NeuerOrdner("karte"))
+        f.cb_Kasse.SelectedIndex = 0
+        Using New Boxen
+            f.btn_Einlesen.PerformClick()
+        End Using
+        Return root
+    End Function
+End Module
