@@ -34,3 +34,38 @@ Friend Class Boxen
         uhr.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' Answers the next file dialog with the given path: the name goes into its name box and its
+''' open/save button is clicked.
+''' </summary>
+Friend Class Dateidialog
+    Implements IDisposable
+    Private WithEvents uhr As New Timer With {.Interval = 100}
+    Private ReadOnly pfad As String
+
+    Public Sub New(ByVal datei As String)
+        pfad = datei
+        uhr.Start()
+    End Sub
+
+    Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(Alle(k)))
+    End Function
+
+    Private Sub uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles uhr.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            Dim name As ComboBox = Alle(f).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            Dim knopf As Button = Alle(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open")
+            If name Is Nothing OrElse knopf Is Nothing Then Continue For
+            uhr.Stop()
+            name.Text = pfad
+            knopf.PerformClick()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        uhr.Stop()
+        uhr.Dispose()
+    End Sub
+End Class

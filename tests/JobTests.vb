@@ -108,3 +108,130 @@ Public Class JobTests2
         Assert.True(Haupt.btn_ToCD.Enabled)
     End Sub
 End Class
+
+Public Class JobTests3
+    ''' <summary>
+    ''' All journal rows, columns 0 to 7, with the column labels first, into the file chosen in the
+    ''' save dialog.
+    ''' </summary>
+    <Fact>
+    Public Sub TextExport_schreibtAlleJournalZeilen()
+        Einlesen()
+        Dim datei As String = Path.Combine(NeuerOrdner("text"), "journal.txt")
+        Using dialog As New Dateidialog(datei), boxen As New Boxen
+            Haupt.btn_TextExport.PerformClick()
+            Assert.Contains("9 Zeilen wurden exportiert", boxen.Alle)
+        End Using
+        Dim zeilen() As String = File.ReadAllLines(datei)
+        Assert.Equal(10, zeilen.Length)
+        Assert.Equal("20261201" & vbTab & "FF" & vbTab & "F1" & vbTab & "20261201" & vbTab & "1200" & vbTab & "BOX000000000001X" & vbTab & "06ECR00000000001" & vbTab, zeilen(1))
+        Assert.Equal(8, zeilen(3).Split(CChar(vbTab)).Length)
+    End Sub
+End Class
+
+Public Class JobTests4
+    ''' <summary>
+    ''' Reading a known register again moves its journal into Backup with the next number.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlesen_nummeriertSicherungen()
+        Dim root As String = Einlesen()
+        Einlesen(root)
+        Einlesen(root)
+        Dim backup As String = Path.Combine(root, "BOX000000000001", "Backup")
+        Assert.Equal({"EjAll.001", "EjAll.002"}, Directory.GetFiles(backup).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' The export log dialog's PDF button writes the log as PDF into the export folder.
+    ''' </summary>
+    <Fact>
+    Public Sub LogAlsPdf()
+        Dim root As String = Einlesen()
+        Dim log As Form = KonvToFinEX.My.MyProject.Forms.Form3b
+        Dim uhr As New Timer With {.Interval = 100}
+        AddHandler uhr.Tick, Sub()
+                                 If Not log.Visible Then Exit Sub
+                                 uhr.Stop()
+                                 CType(log.Controls.Find("btn_PDF", True)(0), Button).PerformClick()
+                                 log.Close()
+                             End Sub
+        Using boxen As New Boxen
+            uhr.Start()
+            KonvToFinEX.My.MyProject.Forms.Form3b.Start(False)
+            Assert.Contains("Die PDF-Datei wurde gespeichert", boxen.Alle)
+        End Using
+        Haupt.Enabled = True
+        Dim pdf As String = File.ReadAllText(Path.Combine(root, "BOX000000000001", "Export", "logfile.pdf"), Text.Encoding.GetEncoding(28591))
+        Assert.StartsWith("%PDF-1.4", pdf)
+        Assert.Contains("BOX000000000001", pdf)
+    End Sub
+
+    <Fact>
+    Public Sub Hilfe_ohneDateiMeldung183()
+        Using boxen As New Boxen
+            Haupt.btn_Hilfe.PerformClick()
+            Assert.Contains("Fehler  -183|", boxen.Alle)
+            Assert.Contains("hilfe1.pdf", boxen.Alle)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The trace window: lines go to its list and to the file set with printOut, off stops them,
+    ''' clear empties the list, and the time lines carry the seconds since midnight.
+    ''' </summary>
+    <Fact>
+    Public Sub Trace_ZeilenAusEinLeerenZeit()
+        Dim t As KonvToFinEX.Trace = KonvToFinEX.My.MyProject.Forms.Trace
+        Dim datei As String = Path.Combine(NeuerOrdner("trace"), "trace.txt")
+        Dim liste As ListBox = CType(t.Controls.Find("ListBox1", True)(0), ListBox)
+        t.Show()
+        t.ClearListBox()
+        t.printOut(True, datei)
+        t.ShowX("a", "b")
+        t.btn_aus.PerformClick()
+        t.ShowX("weg")
+        t.Ein()
+        t.ShowXTimeStart("Start")
+        t.printOut(False, "")
+        Assert.Equal(2, liste.Items.Count)
+        Assert.Equal("a, b", liste.Items(0))
+        Dim sekunden As Integer = CInt(CStr(liste.Items(1)).Split(CChar(vbTab))(1))
+        Assert.InRange(sekunden, CInt(DateAndTime.Timer) - 5, CInt(DateAndTime.Timer) + 1)
+        Assert.Equal(2, File.ReadAllLines(datei).Length)
+        t.btn_Clear.PerformClick()
+        Assert.Equal(0, liste.Items.Count)
+        t.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Every message id that the program's code shows has a text in the shipped table.
+    ''' </summary>
+    <Fact>
+    Public Sub Meldungen_habenAlleEinenText()
+        Vorbereiten()
+        Dim quelle As String = Path.Combine(Application.StartupPath, "..", "..", "..", "002_KonvToFinEX", "src")
+        Dim fehlend As New List(Of String)
+        For Each d As String In Directory.GetFiles(quelle, "*.vb")
+            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(File.ReadAllText(d), "cMBox\.(Info|Frage|Warnung|Fehler)\((?:If\(\w+ = 0, )?(\d+)(?:, (\d+)\))?")
+                Dim typ As KonvToFinEX.cMBox.MeldeTyp = [Enum].Parse(GetType(KonvToFinEX.cMBox.MeldeTyp), m.Groups(1).Value)
+                For Each g As Integer In {2, 3}
+                    If m.Groups(g).Success AndAlso KonvToFinEX.cMBox.retMelde(typ, CInt(m.Groups(g).Value), Nothing).Text.Contains("kein Text gefunden") Then fehlend.Add(m.Value)
+                Next
+            Next
+        Next
+        Assert.Empty(fehlend)
+    End Sub
+
+    <Fact>
+    Public Sub Meldung_fuelltTexteUndZeilen()
+        Vorbereiten()
+        Using boxen As New Boxen(DialogResult.Cancel)
+            KonvToFinEX.cMBox.Fehler(6, "a.dat", "b.dat")
+            Assert.Equal("     Fehler  -6|  Die Datei konnte nicht kopiert werden:" & vbNewLine & "  a.dat" & vbNewLine & "  nach b.dat", boxen.Alle)
+            KonvToFinEX.cMBox.Frage(3)
+        End Using
+        Assert.Equal(DialogResult.Cancel, KonvToFinEX.cMBox.retCode)
+        Assert.Contains("kein Text gefunden", KonvToFinEX.cMBox.retMelde(KonvToFinEX.cMBox.MeldeTyp.Warnung, 99, {"x"}).Text)
+    End Sub
+End Class

@@ -48,11 +48,11 @@ Friend Module Programm
 
     ''' <summary>
     ''' Reads the journal as the main window's read button does, for a box register in file mode,
-    ''' into a new data root.
+    ''' into the given or a new data root.
     ''' </summary>
-    Friend Function Einlesen() As String
+    Friend Function Einlesen(Optional ByVal root As String = Nothing) As String
         Dim f As KonvToFinEX.Form1 = Haupt
-        Dim root As String = NeuerOrdner("daten")
+        If root Is Nothing Then root = NeuerOrdner("daten")
         KonvToFinEX.cProg.Pfad.DatenRoot = root & "\"
         KonvToFinEX.cProg.Schalter.fromEJ_File = True
         KonvToFinEX.cProg.Kasse.fromEjALL_File = Journal(NeuerOrdner("karte"))
