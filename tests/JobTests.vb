@@ -235,3 +235,34 @@ Public Class JobTests4
         Assert.Contains("kein Text gefunden", KonvToFinEX.cMBox.retMelde(KonvToFinEX.cMBox.MeldeTyp.Warnung, 99, {"x"}).Text)
     End Sub
 End Class
+
+Public Class JobTests5
+    ''' <summary>
+    ''' A register without a box: the file is copied under the numbered pattern into the register
+    ''' folder, checked, and read from there.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlesen_ohneBox()
+        Dim root As String = Einlesen(ohneBox:=True)
+        Dim s As SheetView = KonvToFinEX.My.MyProject.Forms.Form2.fs.Sheets(0)
+        Assert.Equal(9, s.NonEmptyRowCount)
+        Assert.Equal("08ECR00000000001", s.GetText(0, 5))
+        Assert.Single(Directory.GetFiles(root, "EjALL_1.dat", SearchOption.AllDirectories))
+        Assert.Equal("01.12.2026", Haupt.fs0.Sheets(0).GetText(8, 1))
+    End Sub
+End Class
+
+Public Class StartTests
+    <Fact>
+    Public Sub Start_ohneKassenDateiBrichtAb()
+        Assert.Contains("FehlerCode: " & vbTab & "15", Pruefe(Sub(ini) File.Delete(Path.Combine(ini, "KassenID.txt"))))
+    End Sub
+
+    <Fact>
+    Public Sub Start_falscheKassenZeileBrichtAb()
+        Dim text As String = Pruefe(Sub(ini) File.AppendAllText(Path.Combine(ini, "KassenID.txt"), "9~2" & vbNewLine))
+        Assert.Contains("FehlerCode: " & vbTab & "21", text)
+        Assert.Contains("9~2", text)
+        Assert.Equal("", Pruefe(Sub(ini) File.AppendAllText(Path.Combine(ini, "KassenID.txt"), "; Kommentar" & vbNewLine)))
+    End Sub
+End Class

@@ -26,14 +26,19 @@ Friend Module Programm
     End Function
 
     ''' <summary>
-    ''' A journal of register model 06, box BOX000000000001: the header (FF F1), a receipt of
+    ''' A journal of register model 06, box BOX000000000001 (or of model 08 without a box, whose
+    ''' header holds the ECR id first): the header (FF F1), a receipt of
     ''' 01.12.2026 (51FF) with one line (5102), a cancelled line (5105), a VAT line (5107), a payment
     ''' (510F) and an unknown code (5199), a program record (0105) and a report (8001).
     ''' </summary>
-    Friend Function Journal(ByVal ordner As String) As String
+    Friend Function Journal(ByVal ordner As String, Optional ByVal ohneBox As Boolean = False) As String
         Dim datei As String = Path.Combine(ordner, "EjALL.dat")
         Dim b As New List(Of Byte)
-        b.AddRange(Satz(&HFF, &HF1, "20261201", "1200", "BOX000000000001X", "06ECR00000000001"))
+        If ohneBox Then
+            b.AddRange(Satz(&HFF, &HF1, "20261201", "1200", "08ECR00000000001", "", "", "", ""))
+        Else
+            b.AddRange(Satz(&HFF, &HF1, "20261201", "1200", "BOX000000000001X", "06ECR00000000001"))
+        End If
         b.AddRange(Satz(&H51, &HFF, "20261201", "1230", "0001", "01", "07", "", "S"))
         b.AddRange(Satz(&H51, &H2, "4711", "Brot", "1", "2,50", "2,50", "1", "S"))
         b.AddRange(Satz(&H51, &H5, "4712", "Milch", "1", "1,00", "1,00", "2", "S"))
@@ -47,16 +52,17 @@ Friend Module Programm
     End Function
 
     ''' <summary>
-    ''' Reads the journal as the main window's read button does, for a box register in file mode,
+    ''' Reads the journal as the main window's read button does, for a box register (or one without
+    ''' a box) in file mode,
     ''' into the given or a new data root.
     ''' </summary>
-    Friend Function Einlesen(Optional ByVal root As String = Nothing) As String
+    Friend Function Einlesen(Optional ByVal root As String = Nothing, Optional ByVal ohneBox As Boolean = False) As String
         Dim f As KonvToFinEX.Form1 = Haupt
         If root Is Nothing Then root = NeuerOrdner("daten")
         KonvToFinEX.cProg.Pfad.DatenRoot = root & "\"
         KonvToFinEX.cProg.Schalter.fromEJ_File = True
-        KonvToFinEX.cProg.Kasse.fromEjALL_File = Journal(NeuerOrdner("karte"))
-        f.cb_Kasse.SelectedIndex = 0
+        KonvToFinEX.cProg.Kasse.fromEjALL_File = Journal(NeuerOrdner("karte"), ohneBox)
+        f.cb_Kasse.SelectedIndex = If(ohneBox, 1, 0)
         Using New Boxen
             f.btn_Einlesen.PerformClick()
         End Using

@@ -203,9 +203,9 @@ Public Class Form3b
     toFeld(FeldInhalt.Kasse_Datum_von, cClass.fromSheet0(10, 1, "?"))
     toFeld(FeldInhalt.Kasse_Datum_bis, cClass.fromSheet0(10, 2, "?"))
 
-    toFeld(FeldInhalt.Kasse_BoxId, cProg.Kasse.aktBoxID)
+    toFeld(FeldInhalt.Kasse_BoxId, cFeld.BoxID())
     toFeld(FeldInhalt.Kasse_SN, cProg.Kasse.aktSNR)
-    toFeld(FeldInhalt.Kasse_EcrID, cProg.Kasse.aktEcrID)
+    toFeld(FeldInhalt.Kasse_EcrID, cFeld.EcrID())
     toFeld(FeldInhalt.Kasse_max_Vorlage, cClass.fromSheet0(13, 1, "?"))
     toFeld(FeldInhalt.Kasse_max_Bon_all, cClass.fromSheet0(20, 1, "?"))
     toFeld(FeldInhalt.Kasse_max_Bon_Kopf, cClass.fromSheet0(14, 1, "?"))
