@@ -24,6 +24,28 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Mwst_manuellAusDialog()
+        Dim dlg As KonvToFinEX.formMwst = KonvToFinEX.My.MyProject.Forms.formMwst
+        Dim uhr As New Timer With {.Interval = 100}
+        AddHandler uhr.Tick, Sub()
+                                 If Not dlg.Visible Then Exit Sub
+                                 uhr.Stop()
+                                 dlg.tb_Label.Text = "Manuell"
+                                 dlg.Mwst1.Value = 19
+                                 dlg.rb_MwstExcl.Checked = True
+                                 dlg.btn_OK.PerformClick()
+                             End Sub
+        uhr.Start()
+        Haupt.cb_Mwst.SelectedIndex = 1
+        Dim s As SheetView = Haupt.fsMwst.Sheets(0)
+        Assert.Equal("Mwst-1", s.GetText(0, 0))
+        Assert.Equal(19D.ToString("0.000#"), s.GetText(0, 1))
+        Assert.Equal("excl.", s.GetText(3, 2))
+        Assert.Equal("  Manuell", Haupt.fsMwst.TitleInfo.Text)
+        Assert.True(Haupt.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub Einlesen_fuelltJournalUndUebersicht()
         Dim root As String = Einlesen()
         Dim s As SheetView = KonvToFinEX.My.MyProject.Forms.Form2.fs.Sheets(0)

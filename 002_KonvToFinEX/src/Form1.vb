@@ -86,7 +86,10 @@ Public Class Form1
         Dim err As Integer = 0
         cProg.Mwst.aktListenID = cb_Mwst.SelectedIndex
         If Mwst.MwstListe(cb_Mwst.SelectedIndex).Typ = "0" Then
-            If formMwst.ShowDialog() = DialogResult.OK Then cProg.Mwst.aktListeOK = Mwst.ladeManTabelle()
+            formMwst.ShowDialog()
+            ' The dialog ends by Hide, which leaves this window disabled under Mono.
+            Enabled = True
+            cProg.Mwst.aktListeOK = Mwst.ladeManTabelle()
         Else
             cProg.Mwst.aktListeOK = Mwst.LadeMwst_Typ1(err)
         End If
@@ -159,8 +162,7 @@ Public Class Form1
     Private Sub btn_Export_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Export.Click
         lb_ExportPfad.Text = cProg.Kasse.Pfad.Export
         Form3b.Start(True)
-        ' Under Mono a modal dialog that ends by Hide (as the export's save does) leaves this
-        ' window disabled.
+        ' The dialog ends by Hide, which leaves this window disabled under Mono.
         Enabled = True
     End Sub
 
