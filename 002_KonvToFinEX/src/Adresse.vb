@@ -3,7 +3,7 @@
 ''' cAktion.Pfad_Suchen.
 ''' </summary>
 Public Class Adresse
-    Inherits System.Windows.Forms.Form
+    Inherits Datenfenster
     Friend tb_Kasse1 As New TextBox
     Friend tb_Kasse2 As New TextBox
     Friend tb_Modell As New TextBox
@@ -21,12 +21,5 @@ Public Class Adresse
             Controls.Add(p.Value)
             y += 30
         Next
-    End Sub
-
-    Private Sub Adresse_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        If e.CloseReason = CloseReason.UserClosing Then
-            e.Cancel = True
-            Hide()
-        End If
     End Sub
 End Class
