@@ -187,7 +187,7 @@ Namespace FarPoint.Win.Spread
             If r < s.RowCount AndAlso c < s.ColumnCount Then
                 s.ActiveRowIndex = r
                 s.ActiveColumnIndex = c
-                RaiseEvent CellClick(Me, New CellClickEventArgs(r, c, e.Button))
+                RaiseEvent CellClick(Me, New CellClickEventArgs(r, c))
             End If
         End Sub
 

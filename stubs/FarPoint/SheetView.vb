@@ -27,10 +27,8 @@ Namespace FarPoint.Win.Spread
         Public Property LockFont As Font
         Public Property SelectionFont As Font
         Public Property FrozenColumnCount As Integer
-        Public Property FrozenRowCount As Integer
         Public Property ActiveRowIndex As Integer
         Public Property ActiveColumnIndex As Integer
-        Public Property DefaultStyle As New StyleInfo
         Public Property GridLineColor As Color = Color.LightGray
         Public Property BackColor As Color = Color.White
         ''' <summary>The control that shows this sheet, once it is added to one.</summary>
@@ -168,15 +166,6 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property NonEmptyRowCount As Integer
             Get
                 Return GetLastNonEmptyRow(NonEmptyItemFlag.Data) + 1
-            End Get
-        End Property
-        Public ReadOnly Property NonEmptyColumnCount As Integer
-            Get
-                Dim m As Integer = -1
-                For Each z As Cell In Cells.Items.Values
-                    If z.Value IsNot Nothing AndAlso z.Column > m Then m = z.Column
-                Next
-                Return m + 1
             End Get
         End Property
         ''' <summary>The index of the last row that holds data, -1 when none does.</summary>

@@ -2,7 +2,6 @@
 ' a small working replacement written from its callers. Sheets keep their cells in memory, the
 ' control draws the active sheet and its tab strip, and the files are written in plain formats.
 Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace FarPoint.Win
     Public Enum VisualStyles
@@ -119,32 +118,24 @@ Namespace FarPoint.Win.Spread
 
     Public Class TitleInfo
         Public Property Text As String = ""
-        Public Property Visible As Boolean
         Public Property Font As Font
-        Public Property ForeColor As Color = Color.Empty
-        Public Property BackColor As Color = Color.Empty
         Public Property HorizontalAlign As CellHorizontalAlignment = CellHorizontalAlignment.Center
         Public Property VerticalAlign As CellVerticalAlignment = CellVerticalAlignment.Center
-        Public Property Height As Integer = 20
     End Class
 
     Public Class PrintInfo
         Public Property PrintToPdf As Boolean
         Public Property PdfFileName As String = ""
         Public Property Centering As Centering
-        Public Property Header As String = ""
-        Public Property Footer As String = ""
     End Class
 
     Public Class CellClickEventArgs
         Inherits EventArgs
         Public ReadOnly Property Row As Integer
         Public ReadOnly Property Column As Integer
-        Public ReadOnly Property Button As MouseButtons
-        Public Sub New(ByVal row As Integer, ByVal column As Integer, ByVal button As MouseButtons)
+        Public Sub New(ByVal row As Integer, ByVal column As Integer)
             Me.Row = row
             Me.Column = column
-            Me.Button = button
         End Sub
     End Class
 
@@ -160,10 +151,8 @@ Namespace FarPoint.Win.Spread
         Public Property HorizontalAlignment As CellHorizontalAlignment
         Public Property VerticalAlignment As CellVerticalAlignment
         Public Property ColumnSpan As Integer = 1
-        Public Property RowSpan As Integer = 1
         Public Property Locked As Boolean
         Public Property CellType As Object
-        Public Property Note As String = ""
         Friend Sub New(ByVal s As SheetView, ByVal r As Integer, ByVal c As Integer)
             Sheet = s
             Row = r
@@ -233,7 +222,6 @@ Namespace FarPoint.Win.Spread
         Public Property HorizontalAlignment As CellHorizontalAlignment
         Public Property VerticalAlignment As CellVerticalAlignment
         Public Property VisualStyles As FarPoint.Win.VisualStyles
-        Public Property Tag As Object
         Friend Sub New(ByVal o As LineCollection, ByVal i As Integer, ByVal size As Integer)
             owner = o
             Index = i
