@@ -36,6 +36,7 @@ Public Class JobTests
                                  dlg.btn_OK.PerformClick()
                              End Sub
         uhr.Start()
+        KonvToFinEX.My.MyProject.Forms.Form5.Show()
         Haupt.cb_Mwst.SelectedIndex = 1
         Dim s As SheetView = Haupt.fsMwst.Sheets(0)
         Assert.Equal("Mwst-1", s.GetText(0, 0))
@@ -43,6 +44,7 @@ Public Class JobTests
         Assert.Equal("excl.", s.GetText(3, 2))
         Assert.Equal("  Manuell", Haupt.fsMwst.TitleInfo.Text)
         Assert.True(Haupt.Enabled)
+        Assert.True(KonvToFinEX.My.MyProject.Forms.Form5.Enabled)
     End Sub
 
     <Fact>
@@ -115,10 +117,12 @@ Public Class JobTests2
                                      CType(f.Controls.Find("btn_Save", True)(0), Button).PerformClick()
                                  End If
                              End Sub
+        KonvToFinEX.My.MyProject.Forms.FormOFD.Show()
         Using boxen As New Boxen
             uhr.Start()
             Haupt.btn_Export.PerformClick()
         End Using
+        Assert.True(KonvToFinEX.My.MyProject.Forms.FormOFD.Enabled)
         Dim export As String = Path.Combine(root, "BOX000000000001", "Export")
         For Each d As String In {"index.xml", "gdpdu-01-08-2002.dtd", "p1p2Text.txt", "logfile.pdf", "ECR-BON_Pos.txt", "ECR-BON-Kopf.txt", "ECR-BON_ALL.txt"}
             Assert.True(File.Exists(Path.Combine(export, d)), d)

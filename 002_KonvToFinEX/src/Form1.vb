@@ -87,8 +87,8 @@ Public Class Form1
         cProg.Mwst.aktListenID = cb_Mwst.SelectedIndex
         If Mwst.MwstListe(cb_Mwst.SelectedIndex).Typ = "0" Then
             formMwst.ShowDialog()
-            ' The dialog ends by Hide, which leaves this window disabled under Mono.
-            Enabled = True
+            ' The dialog ends by Hide, which leaves every open window disabled under Mono.
+            For Each f As Form In Application.OpenForms : f.Enabled = True : Next
             cProg.Mwst.aktListeOK = Mwst.ladeManTabelle()
         Else
             cProg.Mwst.aktListeOK = Mwst.LadeMwst_Typ1(err)
@@ -162,8 +162,8 @@ Public Class Form1
     Private Sub btn_Export_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Export.Click
         lb_ExportPfad.Text = cProg.Kasse.Pfad.Export
         Form3b.Start(True)
-        ' The dialog ends by Hide, which leaves this window disabled under Mono.
-        Enabled = True
+        ' The dialog ends by Hide, which leaves every open window disabled under Mono.
+        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
     End Sub
 
     Private Sub btn_TextExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_TextExport.Click
