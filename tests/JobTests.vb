@@ -182,24 +182,39 @@ Public Class JobTests4
                                  CType(log.Controls.Find("btn_PDF", True)(0), Button).PerformClick()
                                  log.Close()
                              End Sub
+        Dim datei As String = Path.Combine(root, "BOX000000000001", "Export", "logfile.pdf")
         Using boxen As New Boxen
             uhr.Start()
-            KonvToFinEX.My.MyProject.Forms.Form3b.Start(False)
+            Assert.Equal(datei, Geoeffnet(Sub() KonvToFinEX.My.MyProject.Forms.Form3b.Start(False)))
             Assert.Contains("Die PDF-Datei wurde gespeichert", boxen.Alle)
+            Assert.DoesNotContain("Interner Fehler", boxen.Alle)
         End Using
         Haupt.Enabled = True
-        Dim pdf As String = File.ReadAllText(Path.Combine(root, "BOX000000000001", "Export", "logfile.pdf"), Text.Encoding.GetEncoding(28591))
+        Dim pdf As String = File.ReadAllText(datei, Text.Encoding.GetEncoding(28591))
         Assert.StartsWith("%PDF-1.4", pdf)
         Assert.Contains("BOX000000000001", pdf)
     End Sub
 
+    ''' <summary>
+    ''' Help opens the shipped help file in the desktop's viewer; without it, message 183 names it.
+    ''' </summary>
     <Fact>
-    Public Sub Hilfe_ohneDateiMeldung183()
+    Public Sub Hilfe_oeffnetHilfedateiOhneDateiMeldung183()
+        Dim hilfe As String = Path.Combine(Application.StartupPath, "vorlagen", "KonvToFinEX.pdf")
         Using boxen As New Boxen
-            Haupt.btn_Hilfe.PerformClick()
-            Assert.Contains("Fehler  -183|", boxen.Alle)
-            Assert.Contains("hilfe1.pdf", boxen.Alle)
+            Assert.Equal(hilfe, Geoeffnet(Sub() Haupt.btn_Hilfe.PerformClick()))
+            Assert.Empty(boxen.Texte)
         End Using
+        File.Move(hilfe, hilfe & ".weg")
+        Try
+            Using boxen As New Boxen
+                Haupt.btn_Hilfe.PerformClick()
+                Assert.Contains("Fehler  -183|", boxen.Alle)
+                Assert.Contains(KonvToFinEX.cProg.HelpFile, boxen.Alle)
+            End Using
+        Finally
+            File.Move(hilfe & ".weg", hilfe)
+        End Try
     End Sub
 
     ''' <summary>

@@ -26,4 +26,28 @@ Friend Module Umgebung
         Directory.CreateDirectory(p)
         Return p
     End Function
+
+    Private protokoll As String = Nothing
+
+    ''' <summary>
+    ''' Runs a job with a desktop opener first on PATH (an xdg-open that only records its argument)
+    ''' and returns what the opener got ("" when it was not started within 10 s).
+    ''' </summary>
+    Friend Function Geoeffnet(ByVal job As Action) As String
+        If protokoll Is Nothing Then
+            Dim ordner As String = NeuerOrdner("bin")
+            Dim skript As String = Path.Combine(ordner, "xdg-open")
+            protokoll = Path.Combine(ordner, "geoeffnet.txt")
+            File.WriteAllText(skript, "#!/bin/sh" & vbLf & "printf %s ""$1"" > """ & protokoll & ".neu"" && mv """ & protokoll & ".neu"" """ & protokoll & """" & vbLf)
+            Process.Start(New ProcessStartInfo("chmod", "+x """ & skript & """") With {.UseShellExecute = False}).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", ordner & ":" & Environment.GetEnvironmentVariable("PATH"))
+        End If
+        File.Delete(protokoll)
+        job()
+        For i As Integer = 1 To 100
+            If File.Exists(protokoll) Then Return File.ReadAllText(protokoll)
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
 End Module

@@ -175,7 +175,7 @@ Public Class Form1
     End Sub
 
     Private Sub btn_Hilfe_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Hilfe.Click
-        cProg.showHelp(1)
+        cProg.showPdf(cProg.HelpFile)
     End Sub
 
     Private Sub btn_Journal_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Journal.Click
