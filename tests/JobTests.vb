@@ -291,6 +291,34 @@ Public Class JobTests5
         Assert.Single(Directory.GetFiles(root, "EjALL_1.dat", SearchOption.AllDirectories))
         Assert.Equal("01.12.2026", Haupt.fs0.Sheets(0).GetText(8, 1))
     End Sub
+
+    ''' <summary>
+    ''' A new read empties the working sheets of the journal read before and sets their counts to 0.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlesen_leertArbeitsblaetter()
+        Einlesen()
+        Haupt.btn_Aufteilen.PerformClick()
+        Einlesen()
+        Assert.All(KonvToFinEX.My.MyProject.Forms.Form5.fs.Sheets, Sub(s) Assert.Equal(0, s.NonEmptyRowCount))
+        Assert.Equal("0", Haupt.fs0.Sheets(0).GetText(KonvToFinEX.cECR_REG_All.showRowAnz, 1))
+    End Sub
+
+    ''' <summary>
+    ''' File mode (/ejall=, in a process of its own): read, split, convert, and export into the
+    ''' folder chosen, keeping what else is in it.
+    ''' </summary>
+    <Fact>
+    Public Sub Dateimodus_exportiertInGewaehltenOrdner()
+        Dim export As String = NeuerOrdner("export")
+        File.WriteAllText(Path.Combine(export, "anderes.txt"), "bleibt")
+        Dim p As Process = Kind("dateimodus", export, "/ejall=2,06," & Journal(NeuerOrdner("karte")))
+        Assert.Contains("fertig", p.StandardOutput.ReadToEnd)
+        Assert.True(p.WaitForExit(60000))
+        For Each d As String In {"anderes.txt", "index.xml", "logfile.pdf", "ECR-BON_Pos.txt", "ECR-BON-Kopf.txt"}
+            Assert.True(File.Exists(Path.Combine(export, d)), d)
+        Next
+    End Sub
 End Class
 
 Public Class StartTests

@@ -105,6 +105,9 @@ Public Class Form1
             cAktion.EinLesen_mBox(sheet)
         End If
         If Not cAktion.Einlesen_OK Then Exit Sub
+        ' The working sheets and their counts belong to the journal read before.
+        cClass.clearAllFilterSheet()
+        cClass.setAllFilterAnz_0()
         cAktion.Einlesen_SheetInfo()
         ' The text export takes the journal rows from Erste_Satz to LetzteSatz.
         cProg.Kasse.Tabelle.Erste_Satz = 0
@@ -160,6 +163,11 @@ Public Class Form1
     End Sub
 
     Private Sub btn_Export_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Export.Click
+        ' File mode sets up no register folder, so the user chooses the export folder.
+        If cProg.FileModus Then
+            If Not cAktion.Pfad_Suchen(cProg.Kasse.Pfad.Export) Then Exit Sub
+            cProg.Kasse.Pfad.Export = Tools.String.RightBS(cProg.Kasse.Pfad.Export)
+        End If
         lb_ExportPfad.Text = cProg.Kasse.Pfad.Export
         Form3b.Start(True)
         ' The dialog ends by Hide, which leaves every open window disabled under Mono.

@@ -97,6 +97,12 @@ Public Class cStart
         If sonst.ProgParam(para, inh) Then          ' Parameter /B gesetzt ?
             setPara_Byte(para, inh)
         End If
+        para = "/ejall="
+        inh = ""
+        ' FileModus-Par
+        If sonst.ProgParam(para, inh) Then          ' Parameter /ejall gesetzt ?
+            setPara_FileModus(para, inh)
+        End If
         ' autoPar
         para = "/p="  ' Autoladen-Parameter
         ' The default 7 applies when /p= does not set inh. Per the parameter list it selects all
@@ -323,7 +329,7 @@ Public Class cStart
                         cProg.Modell.ID = part(1)
                         cProg.Modell.Name = "ER-9xx (13)"
                     Case Else
-                        cMBox.intErr(3, "cStart.setPara_FileModus(), falscher Wert für ModellID" & part(0), Nothing)
+                        cMBox.intErr(3, "cStart.setPara_FileModus(), falscher Wert für ModellID" & part(1), Nothing)
                         Exit Sub
                 End Select
                 ' Reached only for a known ID, because Case Else leaves first.
@@ -334,7 +340,7 @@ Public Class cStart
             End Try
             Try
                 If IO.File.Exists(part(2)) = False Then
-                    cMBox.intErr(5, "cStart.setPara_FileModus(), File nicht gefunden" & part(0), Nothing)
+                    cMBox.intErr(5, "cStart.setPara_FileModus(), File nicht gefunden" & part(2), Nothing)
                     Exit Sub
                 End If
                 cProg.Kasse.aktEjALL_File = part(2)

@@ -58,7 +58,10 @@ Namespace FarPoint.Win.Spread
                 Return _rowCount
             End Get
             Set(ByVal v As Integer)
-                _rowCount = Math.Max(0, v)
+                v = Math.Max(0, v)
+                ' Fewer rows drop the cells of the rows that are gone.
+                If v < _rowCount Then ClearRange(v, -1, Integer.MaxValue - v, 0, False)
+                _rowCount = v
                 Changed()
             End Set
         End Property
