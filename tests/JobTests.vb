@@ -83,6 +83,30 @@ Public Class JobTests2
         Assert.Equal(0, fs.Sheets(5).NonEmptyRowCount)
     End Sub
 
+    ''' <summary>
+    ''' The filter dates of overview row 10 (as typed into the grid): only the records from the
+    ''' first to the last date reach the working sheets.
+    ''' </summary>
+    <Fact>
+    Public Sub Aufteilen_nurImDatumsbereich()
+        Einlesen(dreiTage:=True)
+        Dim uebersicht As SheetView = Haupt.fs0.Sheets(0)
+        Try
+            uebersicht.SetText(10, 1, "02.12.2026")
+            uebersicht.SetText(10, 2, "02.12.2026")
+            Haupt.btn_Aufteilen.PerformClick()
+        Finally
+            uebersicht.SetText(10, 1, "")
+            uebersicht.SetText(10, 2, "")
+        End Try
+        Dim fs As FpSpread = KonvToFinEX.My.MyProject.Forms.Form5.fs
+        Assert.Equal(2, fs.Sheets(0).NonEmptyRowCount)
+        Assert.Equal({"20261202", "20261202"}, {fs.Sheets(0).GetText(0, 0), fs.Sheets(0).GetText(1, 0)})
+        Assert.Equal(1, fs.Sheets(3).NonEmptyRowCount)
+        Assert.Equal(0, fs.Sheets(1).NonEmptyRowCount)
+        Assert.Equal("2", uebersicht.GetText(KonvToFinEX.cECR_REG_All.showRowAnz, 1))
+    End Sub
+
     <Fact>
     Public Sub Konvertieren_fuelltBonPosUndKopf()
         Einlesen()

@@ -29,9 +29,10 @@ Friend Module Programm
     ''' A journal of register model 06, box BOX000000000001 (or of model 08 without a box, whose
     ''' header holds the ECR id first): the header (FF F1), a receipt of
     ''' 01.12.2026 (51FF) with one line (5102), a cancelled line (5105), a VAT line (5107), a payment
-    ''' (510F) and an unknown code (5199), a program record (0105) and a report (8001).
+    ''' (510F) and an unknown code (5199), a program record (0105) and a report (8001); with
+    ''' dreiTage also a receipt with one line on each of 02.12.2026 and 03.12.2026.
     ''' </summary>
-    Friend Function Journal(ByVal ordner As String, Optional ByVal ohneBox As Boolean = False) As String
+    Friend Function Journal(ByVal ordner As String, Optional ByVal ohneBox As Boolean = False, Optional ByVal dreiTage As Boolean = False) As String
         Dim datei As String = Path.Combine(ordner, "EjALL.dat")
         Dim b As New List(Of Byte)
         If ohneBox Then
@@ -47,6 +48,10 @@ Friend Module Programm
         b.AddRange(Satz(&H51, &H99, "unbekannt", "", "", "", "", "", "S"))
         b.AddRange(Satz(&H1, &H5, "20261201", "PGM", "", "", "", "", ""))
         b.AddRange(Satz(&H80, &H1, "20261201", "Z-Bericht", "", "", "", "", ""))
+        For Each tag As String In If(dreiTage, {"02", "03"}, {})
+            b.AddRange(Satz(&H51, &HFF, "202612" & tag, "1230", "00" & tag, "01", "07", "", "S"))
+            b.AddRange(Satz(&H51, &H2, "4711", "Brot", "1", "2,50", "2,50", "1", "S"))
+        Next
         File.WriteAllBytes(datei, b.ToArray)
         Return datei
     End Function
@@ -56,12 +61,12 @@ Friend Module Programm
     ''' a box) in file mode,
     ''' into the given or a new data root.
     ''' </summary>
-    Friend Function Einlesen(Optional ByVal root As String = Nothing, Optional ByVal ohneBox As Boolean = False) As String
+    Friend Function Einlesen(Optional ByVal root As String = Nothing, Optional ByVal ohneBox As Boolean = False, Optional ByVal dreiTage As Boolean = False) As String
         Dim f As KonvToFinEX.Form1 = Haupt
         If root Is Nothing Then root = NeuerOrdner("daten")
         KonvToFinEX.cProg.Pfad.DatenRoot = root & "\"
         KonvToFinEX.cProg.Schalter.fromEJ_File = True
-        KonvToFinEX.cProg.Kasse.fromEjALL_File = Journal(NeuerOrdner("karte"), ohneBox)
+        KonvToFinEX.cProg.Kasse.fromEjALL_File = Journal(NeuerOrdner("karte"), ohneBox, dreiTage)
         f.cb_Kasse.SelectedIndex = If(ohneBox, 1, 0)
         Using New Boxen
             f.btn_Einlesen.PerformClick()

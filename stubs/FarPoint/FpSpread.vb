@@ -1,5 +1,6 @@
 ' Stand-in for the FarPoint Spread grid control: the control itself. It draws the active sheet
-' (column labels above, row numbers left, one tab per sheet below) and raises CellClick.
+' (column labels above, row numbers left, one tab per sheet below), raises CellClick and lets a
+' cell that is not locked be typed into.
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -16,6 +17,10 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly hScroll As New HScrollBar
         Private Const TabHoehe As Integer = 20
         Private Const RowHeaderBreite As Integer = 40
+        Private ReadOnly editor As New TextBox With {.Visible = False, .BorderStyle = BorderStyle.FixedSingle}
+        Private editSheet As SheetView
+        Private editRow As Integer
+        Private editCol As Integer
 
         Public ReadOnly Property Sheets As SheetViewCollection
         Public Property TitleInfo As New TitleInfo
@@ -38,6 +43,9 @@ Namespace FarPoint.Win.Spread
             AddHandler hScroll.Scroll, Sub() ScrollTo(topRow, hScroll.Value)
             Controls.Add(vScroll)
             Controls.Add(hScroll)
+            AddHandler editor.KeyDown, AddressOf EditorTaste
+            AddHandler editor.Leave, Sub() EditEnde(True)
+            Controls.Add(editor)
         End Sub
 
         Public Property ActiveSheetIndex As Integer
@@ -87,6 +95,13 @@ Namespace FarPoint.Win.Spread
             End Get
         End Property
 
+        ''' <summary>The bottom of the cell area, above the scroll bar and the tabs.</summary>
+        Private ReadOnly Property GitterUnten As Integer
+            Get
+                Return ClientSize.Height - If(hScroll.Visible, hScroll.Height, 0) - If(TabsShown, TabHoehe, 0)
+            End Get
+        End Property
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             Dim s As SheetView = ActiveSheet
@@ -94,7 +109,7 @@ Namespace FarPoint.Win.Spread
             Dim f As Font = Font
             vScroll.Visible = VerticalScrollBarPolicy <> ScrollBarPolicy.Never
             hScroll.Visible = HorizontalScrollBarPolicy <> ScrollBarPolicy.Never
-            Dim unten As Integer = ClientSize.Height - If(hScroll.Visible, hScroll.Height, 0) - If(TabsShown, TabHoehe, 0)
+            Dim unten As Integer = GitterUnten
             Dim rechts As Integer = ClientSize.Width - If(vScroll.Visible, vScroll.Width, 0)
             If TabsShown Then
                 Dim x As Integer = 0
@@ -156,8 +171,7 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseClick(e)
             Dim s As SheetView = ActiveSheet
-            Dim unten As Integer = ClientSize.Height - If(hScroll.Visible, hScroll.Height, 0) - If(TabsShown, TabHoehe, 0)
-            If TabsShown AndAlso e.Y >= unten Then
+            If TabsShown AndAlso e.Y >= GitterUnten Then
                 Dim x As Integer = 0
                 Using g As Graphics = CreateGraphics()
                     For i As Integer = 0 To Sheets.Count - 1
@@ -170,25 +184,95 @@ Namespace FarPoint.Win.Spread
                 End Using
                 Exit Sub
             End If
-            If s Is Nothing Then Exit Sub
-            Dim y As Integer = If(s.ColumnHeader.Visible, s.GetRowHeight(-1), 0)
-            Dim r As Integer = topRow
-            While r < s.RowCount AndAlso y + s.GetRowHeight(r) <= e.Y
-                y += s.GetRowHeight(r)
-                r += 1
-            End While
-            Dim xx As Integer = If(s.RowHeader.Visible, RowHeaderBreite, 0)
-            Dim c As Integer = leftCol
-            While c < s.ColumnCount AndAlso xx + s.GetColumnWidth(c) <= e.X
-                xx += s.GetColumnWidth(c)
-                c += 1
-            End While
-            If e.Y < If(s.ColumnHeader.Visible, s.GetRowHeight(-1), 0) OrElse e.X < If(s.RowHeader.Visible, RowHeaderBreite, 0) Then Exit Sub
-            If r < s.RowCount AndAlso c < s.ColumnCount Then
+            Dim r, c As Integer
+            If ZelleBei(e.Location, r, c) Then
                 s.ActiveRowIndex = r
                 s.ActiveColumnIndex = c
                 RaiseEvent CellClick(Me, New CellClickEventArgs(r, c))
             End If
+        End Sub
+
+        ''' <summary>
+        ''' The cell of the active sheet at a point of the control; False on the headers, the tabs or
+        ''' past the last row or column.
+        ''' </summary>
+        Private Function ZelleBei(ByVal p As Point, ByRef r As Integer, ByRef c As Integer) As Boolean
+            Dim s As SheetView = ActiveSheet
+            If s Is Nothing OrElse p.Y >= GitterUnten Then Return False
+            Dim y As Integer = If(s.ColumnHeader.Visible, s.GetRowHeight(-1), 0)
+            Dim x As Integer = If(s.RowHeader.Visible, RowHeaderBreite, 0)
+            If p.Y < y OrElse p.X < x Then Return False
+            r = topRow
+            While r < s.RowCount AndAlso y + s.GetRowHeight(r) <= p.Y
+                y += s.GetRowHeight(r)
+                r += 1
+            End While
+            c = leftCol
+            While c < s.ColumnCount AndAlso x + s.GetColumnWidth(c) <= p.X
+                x += s.GetColumnWidth(c)
+                c += 1
+            End While
+            Return r < s.RowCount AndAlso c < s.ColumnCount
+        End Function
+
+        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            Dim r, c As Integer
+            If ZelleBei(e.Location, r, c) Then Bearbeiten(r, c)
+        End Sub
+
+        ''' <summary>Typing on the active cell opens its edit, the typed character added.</summary>
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            Dim s As SheetView = ActiveSheet
+            If s Is Nothing OrElse Char.IsControl(e.KeyChar) Then Exit Sub
+            If Bearbeiten(s.ActiveRowIndex, s.ActiveColumnIndex) Then editor.AppendText(e.KeyChar)
+        End Sub
+
+        ''' <summary>
+        ''' Opens the text box with the cell's text over a shown cell that may be edited: neither it
+        ''' nor its column (nor all columns) Locked, the sheet not ReadOnly.
+        ''' </summary>
+        Private Function Bearbeiten(ByVal r As Integer, ByVal c As Integer) As Boolean
+            Dim s As SheetView = ActiveSheet
+            If r < topRow OrElse c < leftCol OrElse r >= s.RowCount OrElse c >= s.ColumnCount Then Return False
+            Dim z As Cell = s.Cells.Find(r, c)
+            If (s.OperationMode And OperationMode.ReadOnly) <> 0 OrElse s.Columns(-1).Locked OrElse s.Columns(c).Locked OrElse (z IsNot Nothing AndAlso z.Locked) Then Return False
+            Dim y As Integer = If(s.ColumnHeader.Visible, s.GetRowHeight(-1), 0)
+            For i As Integer = topRow To r - 1
+                y += s.GetRowHeight(i)
+            Next
+            Dim x As Integer = If(s.RowHeader.Visible, RowHeaderBreite, 0)
+            For i As Integer = leftCol To c - 1
+                x += s.GetColumnWidth(i)
+            Next
+            editSheet = s
+            editRow = r
+            editCol = c
+            editor.SetBounds(x, y, s.GetColumnWidth(c), s.GetRowHeight(r))
+            editor.Text = s.GetText(r, c)
+            editor.Visible = True
+            editor.Focus()
+            editor.SelectAll()
+            Return True
+        End Function
+
+        ''' <summary>Enter writes the text to the cell, Escape drops it.</summary>
+        Private Sub EditorTaste(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If e.KeyCode <> Keys.Enter AndAlso e.KeyCode <> Keys.Escape Then Exit Sub
+            e.Handled = True
+            EditEnde(e.KeyCode = Keys.Enter)
+        End Sub
+
+        ''' <summary>Closes the text box; with uebernehmen its text goes to the cell.</summary>
+        Private Sub EditEnde(ByVal uebernehmen As Boolean)
+            If editSheet Is Nothing Then Exit Sub
+            Dim s As SheetView = editSheet
+            editSheet = Nothing
+            If uebernehmen Then s.SetText(editRow, editCol, editor.Text)
+            Focus()
+            editor.Visible = False
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
