@@ -104,7 +104,7 @@ Public Class JobTests2
         Assert.Equal({"20261202", "20261202"}, {fs.Sheets(0).GetText(0, 0), fs.Sheets(0).GetText(1, 0)})
         Assert.Equal(1, fs.Sheets(3).NonEmptyRowCount)
         Assert.Equal(0, fs.Sheets(1).NonEmptyRowCount)
-        Assert.Equal("2", uebersicht.GetText(KonvToFinEX.cECR_REG_All.showRowAnz, 1))
+        Assert.Equal("2", uebersicht.GetText(20, 1))
     End Sub
 
     <Fact>
@@ -325,7 +325,9 @@ Public Class JobTests5
         Haupt.btn_Aufteilen.PerformClick()
         Einlesen()
         Assert.All(KonvToFinEX.My.MyProject.Forms.Form5.fs.Sheets, Sub(s) Assert.Equal(0, s.NonEmptyRowCount))
-        Assert.Equal("0", Haupt.fs0.Sheets(0).GetText(KonvToFinEX.cECR_REG_All.showRowAnz, 1))
+        ' Row 20 holds the count of ECR-BonAll; naming cECR_REG_All here would make Mono set that
+        ' class up when it compiles this test, before the main window has built the sheets.
+        Assert.Equal("0", Haupt.fs0.Sheets(0).GetText(20, 1))
     End Sub
 
     ''' <summary>
