@@ -317,14 +317,18 @@ Public Class JobTests5
     End Sub
 
     ''' <summary>
-    ''' A new read empties the working sheets of the journal read before and sets their counts to 0.
+    ''' A new read empties the working sheets, Bon_POS and Bon_KOPF of the journal read before and
+    ''' sets their counts to 0.
     ''' </summary>
     <Fact>
     Public Sub Einlesen_leertArbeitsblaetter()
         Einlesen()
         Haupt.btn_Aufteilen.PerformClick()
+        Haupt.btn_Konvert.PerformClick()
         Einlesen()
         Assert.All(KonvToFinEX.My.MyProject.Forms.Form5.fs.Sheets, Sub(s) Assert.Equal(0, s.NonEmptyRowCount))
+        Dim bons As FpSpread = KonvToFinEX.My.MyProject.Forms.FormOFD.fs
+        Assert.Equal({0, 0}, {bons.Sheets(0).NonEmptyRowCount, bons.Sheets(1).NonEmptyRowCount})
         ' Row 20 holds the count of ECR-BonAll; naming cECR_REG_All here would make Mono set that
         ' class up when it compiles this test, before the main window has built the sheets.
         Assert.Equal("0", Haupt.fs0.Sheets(0).GetText(20, 1))

@@ -7,7 +7,7 @@ Imports System.IO
 ''' </summary>
 Public Module Startpruefung
     Public Sub Main(ByVal args() As String)
-        If args.Length = 3 AndAlso args(0) = "dateimodus" Then Dateimodus(args(1))
+        If args.Length = 3 AndAlso args(0) = "dateimodus" Then Dateimodus(args(1), args(2).Split({","c}, 3)(2))
         If args.Length < 2 OrElse args(0) <> "start" Then Exit Sub
         KonvToFinEX.cProg.Pfad.Ini = args(1)
         Using New Boxen
@@ -46,11 +46,12 @@ Public Module Startpruefung
 
     ''' <summary>
     ''' "Tests.exe dateimodus EXPORT /ejall=2,06,JOURNAL": the program starts in file mode, reads
-    ''' the journal, splits, converts and exports into EXPORT, chosen in the folder dialog; it
-    ''' writes "fertig" when every check passed.
+    ''' the journal named beside "Journal als Text", splits, converts and exports into EXPORT,
+    ''' chosen in the folder dialog; it writes "fertig" when every check passed.
     ''' </summary>
-    Private Sub Dateimodus(ByVal export As String)
+    Private Sub Dateimodus(ByVal export As String, ByVal journal As String)
         Vorbereiten()
+        Assert.Equal(journal, Haupt.lb_EJFile.Text)
         Using boxen As New Boxen
             Haupt.btn_Einlesen.PerformClick()
             Assert.Contains("Das Journal wird aus der Datei gelesen:", boxen.Alle)

@@ -68,7 +68,7 @@ Public Class Form1
             cb_Kasse.Items.Add(k.Name & " (" & k.Id & ")")
         Next
         Mwst.Texte_ComboBox(cb_Mwst)
-        lb_EJFile.Text = If(cProg.Schalter.fromEJ_File, cProg.Kasse.fromEjALL_File, cProg.Kasse.EjALLName)
+        lb_EJFile.Text = If(cProg.FileModus, cProg.Kasse.aktEjALL_File, If(cProg.Schalter.fromEJ_File, cProg.Kasse.fromEjALL_File, cProg.Kasse.EjALLName))
     End Sub
 
     Private Sub cb_Kasse_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cb_Kasse.SelectedIndexChanged
@@ -105,8 +105,10 @@ Public Class Form1
             cAktion.EinLesen_mBox(sheet)
         End If
         If Not cAktion.Einlesen_OK Then Exit Sub
-        ' The working sheets and their counts belong to the journal read before.
+        ' The working sheets, Bon_POS, Bon_KOPF and their counts belong to the journal read before.
         cClass.clearAllFilterSheet()
+        cClass.clearSheet(cECR_REG_Data.sheet, cECR_REG_Data.SheetID)
+        cClass.clearSheet(cECR_REG_Head.sheet, cECR_REG_Head.SheetID)
         cClass.setAllFilterAnz_0()
         cAktion.Einlesen_SheetInfo()
         ' The text export takes the journal rows from Erste_Satz to LetzteSatz.
