@@ -54,7 +54,7 @@ Public Class PelneLinTests
 
     ''' <summary>
     ''' The password dialog with a table made here: a wrong password is refused with a box, the
-    ''' right one (any case) is accepted.
+    ''' right one (any case) is accepted; a new one is not stored as typed, and is accepted next.
     ''' </summary>
     <Fact>
     Public Sub Pw_lehntFalschesAbUndNimmtRichtiges()
@@ -63,24 +63,38 @@ Public Class PelneLinTests
         fs.Sheets(0).SetValue(11, 0, "GEHEIM")
         Dim datei As String = Path.Combine(NeuerOrdner("pw"), "pw.xml")
         PelneLin.fsTools.saveXML(datei, fs)
-        Dim eingaben As New Queue(Of String)({"falsch", "geheim"})
+        Using boxen As New Boxen
+            Assert.True(PwDialog(datei, {"tb_pw", "falsch", "OK"}, {"tb_pw", "geheim", "OK"}).retPwOK)
+            Assert.Contains("falsches Passwort", boxen.Alle)
+            PwDialog(datei, {"tb_pw", "geheim", "btn_neu"}, {"tb_pw1", "neu1234", "tb_pw2", "neu1234", "OK"})
+            Assert.DoesNotContain("NEU1234", File.ReadAllText(datei))
+            Assert.True(PwDialog(datei, {"tb_pw", "neu1234", "OK"}).retPwOK)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens the password dialog and takes its steps in turn: fields and texts, then the button.
+    ''' </summary>
+    Private Function PwDialog(ByVal datei As String, ByVal ParamArray schritte()() As String) As PelneLin.pw
+        Dim offen As New Queue(Of String())(schritte)
         Dim uhr As New Timer With {.Interval = 100}
         AddHandler uhr.Tick, Sub()
                                  Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is PelneLin.pw)
-                                 If f Is Nothing OrElse Not f.Visible OrElse eingaben.Count = 0 Then Exit Sub
+                                 If f Is Nothing OrElse Not f.Visible OrElse offen.Count = 0 Then Exit Sub
                                  If Application.OpenForms.Cast(Of Form).Any(Function(x) x.GetType.Name = "MessageBoxForm") Then Exit Sub
-                                 f.Controls.Find("tb_pw", True)(0).Text = eingaben.Dequeue
-                                 CType(f.Controls.Find("OK", True)(0), Button).PerformClick()
+                                 Dim s() As String = offen.Dequeue
+                                 For i As Integer = 0 To s.Length - 2 Step 2
+                                     f.Controls.Find(s(i), True)(0).Text = s(i + 1)
+                                 Next
+                                 CType(f.Controls.Find(s.Last, True)(0), Button).PerformClick()
                              End Sub
-        Dim dlg As PelneLin.pw
-        Using boxen As New Boxen
-            uhr.Start()
-            dlg = New PelneLin.pw(datei)
+        uhr.Start()
+        Try
+            Return New PelneLin.pw(datei)
+        Finally
             uhr.Stop()
-            Assert.Contains("falsches Passwort", boxen.Alle)
-        End Using
-        Assert.True(dlg.retPwOK)
-    End Sub
+        End Try
+    End Function
 
     ''' <summary>
     ''' A message from the shipped table: {1} filled, "|" a new line, {T} a tab, the title from

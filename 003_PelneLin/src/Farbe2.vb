@@ -218,9 +218,8 @@ weiter:
 
         Dim OS_W7 As String = Pfade.progPfad.Vorlage
         Dim OS_Large As String = System.Environment.OSVersion.Version.ToString
-        ' Only the first character of the version string is read. For example, "6.1.7601.65536"
-        ' gives 6 and the Vista/7 file, while a major version of 10 gives 1.
-        Dim OS_Small As Int32 = CInt(Mid(OS_Large, 1, 1))
+        ' The major version is read. For example, "6.1.7601.65536" gives 6 and the Vista/7 file.
+        Dim OS_Small As Int32 = CInt(Split(OS_Large, ".")(0))
 
         If OS_Small > 5 Then
             OS_Vista_7 = True

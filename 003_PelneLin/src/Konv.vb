@@ -75,7 +75,7 @@ Public Class Konv
 
     Public Shared Function makeText(ByVal Bytes As Byte()) As String
         Dim s As String
-        s = System.Text.Encoding.Default.GetString(Bytes, 0, Bytes.Count() - 1)
+        s = System.Text.Encoding.Default.GetString(Bytes, 0, Bytes.Count())
         s = Replace(s, vbNullChar, "")
         If s = "" Then s = " "
         Return s

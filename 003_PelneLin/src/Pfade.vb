@@ -73,8 +73,8 @@ Public Class Pfade
     Friend Const aktKasse_aktivXml As String = "aktiv.ini"
 
     ''' <summary>
-    ''' Filled by setKasse. fileEjALL_PC and fileEjALL_ECR hold bare names only until the first
-    ''' setKasseEjALL_Files call, which builds on their current values.
+    ''' Filled by setKasse. fileEjALL_PC and fileEjALL_ECR hold bare names until
+    ''' setKasseEjALL_Files makes them full paths.
     ''' </summary>
     Public Structure aktKasse
         Public Shared Name As String = ""
@@ -284,8 +284,8 @@ Try1:
     ''' <param name="kasID">Kassen-ID</param>
     Public Shared Sub setKasseEjALL_Files(ByVal kasID As String)
         ' Needs setKasse first. kasID "01" gives ...\EjALL\01pc.ej.
-        aktKasse.fileEjALL_PC = aktKasse.pfadEjALL & kasID & aktKasse.fileEjALL_PC
-        aktKasse.fileEjALL_ECR = aktKasse.pfadEjALL & kasID & aktKasse.fileEjALL_ECR
+        aktKasse.fileEjALL_PC = aktKasse.pfadEjALL & kasID & "pc.ej"
+        aktKasse.fileEjALL_ECR = aktKasse.pfadEjALL & kasID & "ecr.ej"
     End Sub
 
 
@@ -682,12 +682,12 @@ Try1:
         ' Needs setProg first, so that Kassen is absolute.
         di = New IO.DirectoryInfo(pfad)
 
-        ' Takes the newest subfolder by creation time, not the highest number. A missing Kassen
-        ' folder raises an IOException (err 20). No subfolders makes the index fail, and tmpStr
-        ' stays empty, so the count goes on from 0 and the first folder is "1".
+        ' Takes the subfolder with the highest number. A missing Kassen folder raises an
+        ' IOException (err 20). No subfolders makes the index fail, so the count goes on from 0
+        ' and the first folder is "1".
         Try
             ' Nr des zuletzt angelegten Unterverzeichnisses ermitteln
-            tmpStr = (From fi In di.GetDirectories() Order By fi.CreationTime Descending).ToList()(0).ToString
+            tmpStr = (From fi In di.GetDirectories() Order By Val(fi.Name) Descending).ToList()(0).ToString
         Catch ioex As IO.IOException
             ' Fehler in den IO-Funktionen fangen
             err = 20
@@ -696,7 +696,7 @@ Try1:
             GoTo TryExit
         Catch ex As Exception
             ' ohne Unterverzeichnis wird mit "0" weitergemacht
-            If tmpStr <> "" Then
+            If Not TypeOf ex Is ArgumentOutOfRangeException Then
                 err = 21
 
                 eTxt = "Sonstiger Fehler beim ermitteln der Unterpfade" & vbNewLine _
@@ -707,8 +707,8 @@ Try1:
 
         If tmpStr = "" Then tmpStr = "0"
         Try
-            ' A newest folder name that is not a number, such as "abc", gives err 22. The newest
-            ' folder "7" gives "8".
+            ' A highest folder name that is not a number, such as "abc" when no name is a number,
+            ' gives err 22. The highest folder "7" gives "8".
             iNr = CInt(tmpStr) + 1
         Catch ex As Exception
             err = 22

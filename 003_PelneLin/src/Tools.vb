@@ -253,10 +253,10 @@ Public Class Tools
     End Sub
 
     ''' <summary>
-    ''' Every call creates a new ToolTip. It appears after 1 s and stays for 3 s.
+    ''' One ToolTip serves every call. It appears after 1 s and stays for 3 s.
     ''' </summary>
     Public Shared Sub setToolTip(ByVal o As Object, ByVal txt As String)
-        Dim toolTipX As New ToolTip()
+        Static toolTipX As New ToolTip()
         With toolTipX
             .ShowAlways = True
             .AutoPopDelay = 3000

@@ -1,10 +1,10 @@
 Public Class cToolTip
 
     ''' <summary>
-    ''' Every call creates a new ToolTip. The balloon appears after 100 ms and stays for 2 s.
+    ''' One ToolTip serves every call. The balloon appears after 100 ms and stays for 2 s.
     ''' </summary>
     Public Shared Sub setToolTip(ByVal o As Object, ByVal txt As String)
-        Dim toolTipX As New ToolTip()
+        Static toolTipX As New ToolTip()
         With toolTipX
             .AutoPopDelay = 2000
             .ShowAlways = True

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports System.IO
 ''' <summary>
 ''' All state is Shared, so a new instance replaces the file, sheets, progress bar and error of any
-''' earlier one.
+''' earlier one, and a sheet it is not given is not loaded.
 ''' </summary>
 Public Class fromEjALL
 
@@ -34,6 +34,8 @@ Public Class fromEjALL
         wrongBoxID_OK = wrongBoxID_
         errID = 0
         errTxt = ""
+        bEinzel = False
+        bFelder = False
         Try
             datei = datei_
             If datei = "" Then
@@ -248,7 +250,7 @@ Public Class fromEjALL
                         p1 = Konv.Int_HEX(byte_(i))
                         p3 = 2
                     Else
-                        If byte_(i) = 9 Then
+                        If byte_(i) = 9 And p3 < anzFelder Then
                             zndg = zndg & " | "
                             p3 = p3 + 1
                         Else
@@ -324,6 +326,8 @@ Public Class fromEjALL
         If file.Length < 69 Then
             err = 14
             eTxt = "Die Länge der EjALL-Datei ist zu klein!"
+            br1.Dispose()
+            fs1.Dispose()
             Exit Function
         End If
         ' The header is read up to its first 0 byte or up to 60 bytes, whichever comes first.

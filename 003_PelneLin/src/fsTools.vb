@@ -170,7 +170,7 @@ Public Class fsTools
         Dim ispalte As Integer = 0
         Try
             With sheet
-                For ispalte = 0 To .ColumnCount
+                For ispalte = 0 To .ColumnCount - 1
                     Summe += .GetColumnWidth(ispalte)
                 Next
                 ' The control's Width is set, not the sheet's, so it applies to the whole

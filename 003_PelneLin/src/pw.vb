@@ -68,12 +68,13 @@ Public Class pw
 	Private Function verifyPW() As Boolean
 		Dim rtc As Boolean = True
 
-		If UCase(tb_pw.Text) = pwAkt Then
+		If pwForm(UCase(tb_pw.Text)) = pwAkt Then
 			pwOK = True
 		Else
 			If falschIst > 3 Then
 				MsgBox("falsches Passwort zu oft ...")
 				Me.Close()
+				Return False
 			End If
 			MsgBox("falsches Passwort")
 			falschIst += 1
@@ -81,6 +82,19 @@ Public Class pw
 			rtc = False
 		End If
 		Return rtc
+	End Function
+	''' <summary>
+	''' A new password is stored as "SALT$KEY" (PBKDF2, upper-case hex, 73 characters); one stored
+	''' in plain text before, and the default, are compared as they are.
+	''' </summary>
+	Private Function pwForm(ByVal pw_ As String) As String
+		If Len(pwAkt) <> 73 OrElse Mid(pwAkt, 33, 1) <> "$" Then Return pw_
+		Return pwHash(pw_, Mid(pwAkt, 1, 32))
+	End Function
+	Private Shared Function pwHash(ByVal pw_ As String, ByVal salt As String) As String
+		Using kdf As New System.Security.Cryptography.Rfc2898DeriveBytes(pw_, System.Text.Encoding.ASCII.GetBytes(salt), 10000)
+			Return salt & "$" & BitConverter.ToString(kdf.GetBytes(20)).Replace("-", "")
+		End Using
 	End Function
 	Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
 		Dim pw_ As String = ""
@@ -103,7 +117,7 @@ Public Class pw
 			Exit Sub
 		End If
 		Try
-			pw_ = UCase(tb_pw1.Text)
+			pw_ = pwHash(UCase(tb_pw1.Text), BitConverter.ToString(Guid.NewGuid.ToByteArray).Replace("-", ""))
 			sheet.SetValue(row, 0, pw_)
 			If Not fsTools.saveXML(xmlDatei, fs) Then
 				MsgBox("Fehler beim Speichern des Passworts ..")
