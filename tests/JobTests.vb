@@ -51,7 +51,7 @@ Public Class JobTests
     Public Sub Einlesen_fuelltJournalUndUebersicht()
         Dim root As String = Einlesen()
         Dim s As SheetView = KonvToFinEX.My.MyProject.Forms.Form2.fs.Sheets(0)
-        Assert.Equal(9, s.NonEmptyRowCount)
+        Assert.Equal(10, s.NonEmptyRowCount)
         Assert.Equal("51", s.GetText(1, 1))
         Assert.Equal("FF", s.GetText(1, 2))
         Assert.Equal("Brot", s.GetText(2, 4))
@@ -73,7 +73,7 @@ Public Class JobTests2
         Haupt.btn_Aufteilen.PerformClick()
         Dim fs As FpSpread = KonvToFinEX.My.MyProject.Forms.Form5.fs
         Assert.Equal("ECR-BonAll", fs.Sheets(0).SheetName)
-        Assert.Equal(6, fs.Sheets(0).NonEmptyRowCount)
+        Assert.Equal(7, fs.Sheets(0).NonEmptyRowCount)
         Assert.Equal(1, fs.Sheets(1).NonEmptyRowCount)
         Assert.Equal("PGM", fs.Sheets(1).GetText(0, 4))
         Assert.Equal(1, fs.Sheets(2).NonEmptyRowCount)
@@ -121,9 +121,10 @@ Public Class JobTests2
         Assert.Equal("2,50", pos.GetText(0, 9))
         Assert.Equal("x", pos.GetText(1, 12))
         Dim kopf As SheetView = fs.Sheets(1)
-        Assert.Equal(2, kopf.NonEmptyRowCount)
+        Assert.Equal(3, kopf.NonEmptyRowCount)
         Assert.Equal("0,40", kopf.GetText(0, 14))
         Assert.Equal("BAR", kopf.GetText(1, 18))
+        Assert.Equal({"KARTE", "5,00"}, {kopf.GetText(2, 18), kopf.GetText(2, 17)})
         Assert.Contains("unbekannt", fs.Sheets(2).GetText(0, 4) & fs.Sheets(2).GetText(0, 3))
         Assert.Equal("99", fs.Sheets(3).GetText(0, 3))
     End Sub
@@ -170,10 +171,10 @@ Public Class JobTests3
         Dim datei As String = Path.Combine(NeuerOrdner("text"), "journal.txt")
         Using dialog As New Dateidialog(datei), boxen As New Boxen
             Haupt.btn_TextExport.PerformClick()
-            Assert.Contains("9 Zeilen wurden exportiert", boxen.Alle)
+            Assert.Contains("10 Zeilen wurden exportiert", boxen.Alle)
         End Using
         Dim zeilen() As String = File.ReadAllLines(datei)
-        Assert.Equal(10, zeilen.Length)
+        Assert.Equal(11, zeilen.Length)
         Assert.Equal("20261201" & vbTab & "FF" & vbTab & "F1" & vbTab & "20261201" & vbTab & "1200" & vbTab & "BOX000000000001X" & vbTab & "06ECR00000000001" & vbTab, zeilen(1))
         Assert.Equal(8, zeilen(3).Split(CChar(vbTab)).Length)
     End Sub
@@ -310,7 +311,7 @@ Public Class JobTests5
     Public Sub Einlesen_ohneBox()
         Dim root As String = Einlesen(ohneBox:=True)
         Dim s As SheetView = KonvToFinEX.My.MyProject.Forms.Form2.fs.Sheets(0)
-        Assert.Equal(9, s.NonEmptyRowCount)
+        Assert.Equal(10, s.NonEmptyRowCount)
         Assert.Equal("08ECR00000000001", s.GetText(0, 5))
         Assert.Single(Directory.GetFiles(root, "EjALL_1.dat", SearchOption.AllDirectories))
         Assert.Equal("01.12.2026", Haupt.fs0.Sheets(0).GetText(8, 1))
@@ -363,5 +364,15 @@ Public Class StartTests
         Assert.Contains("FehlerCode: " & vbTab & "21", text)
         Assert.Contains("9~2", text)
         Assert.Equal("", Pruefe(Sub(ini) File.AppendAllText(Path.Combine(ini, "KassenID.txt"), "; Kommentar" & vbNewLine)))
+    End Sub
+
+    ''' <summary>
+    ''' /e= names a file that is not there, and OK on the question starts without it.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_fehlendeJournalDateiStartetOhne()
+        Dim p As Process = Kind("journal", "/e=" & Path.Combine(NeuerOrdner("karte"), "fehlt.dat"))
+        Assert.Contains("Journal=EjALL.dat" & vbLf, p.StandardOutput.ReadToEnd)
+        Assert.True(p.WaitForExit(60000))
     End Sub
 End Class

@@ -29,7 +29,7 @@ Friend Module Programm
     ''' A journal of register model 06, box BOX000000000001 (or of model 08 without a box, whose
     ''' header holds the ECR id first): the header (FF F1), a receipt of
     ''' 01.12.2026 (51FF) with one line (5102), a cancelled line (5105), a VAT line (5107), a payment
-    ''' (510F) and an unknown code (5199), a program record (0105) and a report (8001); with
+    ''' (510F), a card payment (51F3) and an unknown code (5199), a program record (0105) and a report (8001); with
     ''' dreiTage also a receipt with one line on each of 02.12.2026 and 03.12.2026.
     ''' </summary>
     Friend Function Journal(ByVal ordner As String, Optional ByVal ohneBox As Boolean = False, Optional ByVal dreiTage As Boolean = False) As String
@@ -45,6 +45,7 @@ Friend Module Programm
         b.AddRange(Satz(&H51, &H5, "4712", "Milch", "1", "1,00", "1,00", "2", "S"))
         b.AddRange(Satz(&H51, &H7, "1", "", "0,40", "2,50", "19,000", "", "S"))
         b.AddRange(Satz(&H51, &HF, "", "BAR", "2,50", "", "", "", "S"))
+        b.AddRange(Satz(&H51, &HF3, "", "KARTE", "", "", "5,00", "", "S"))
         b.AddRange(Satz(&H51, &H99, "unbekannt", "", "", "", "", "", "S"))
         b.AddRange(Satz(&H1, &H5, "20261201", "PGM", "", "", "", "", ""))
         b.AddRange(Satz(&H80, &H1, "20261201", "Z-Bericht", "", "", "", "", ""))

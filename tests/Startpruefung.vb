@@ -3,11 +3,14 @@ Imports System.IO
 ''' <summary>
 ''' The start checks end the process on a failure (cStart.undAbbruch), so a test runs them in a
 ''' process of its own: "Tests.exe start INI" checks the vorlagen folder INI as the program's start
-''' does, answering the abort box. So does a job that needs a start switch ("dateimodus").
+''' does, answering the abort box. So does a job that needs a start switch ("dateimodus"), and a
+''' start with its boxes answered OK that writes the journal named beside "Journal als Text"
+''' ("journal").
 ''' </summary>
 Public Module Startpruefung
     Public Sub Main(ByVal args() As String)
         If args.Length = 3 AndAlso args(0) = "dateimodus" Then Dateimodus(args(1), args(2).Split({","c}, 3)(2))
+        If args.Length = 2 AndAlso args(0) = "journal" Then Vorbereiten() : Console.WriteLine("Journal=" & Haupt.lb_EJFile.Text)
         If args.Length < 2 OrElse args(0) <> "start" Then Exit Sub
         KonvToFinEX.cProg.Pfad.Ini = args(1)
         Using New Boxen

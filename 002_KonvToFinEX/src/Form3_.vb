@@ -29,10 +29,11 @@ Public Class Form3_
     Friend Const _PC_EjALL_Anz As Integer = 24
 
     ''' <summary>
-    ''' Closing is cancelled and the form is only hidden, so the same instance is kept and start()
-    ''' can show it again.
+    ''' The user's close is cancelled and the form is only hidden, so the same instance is kept and
+    ''' start() can show it again.
     ''' </summary>
     Private Sub Form3_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -6,7 +6,9 @@ Imports FarPoint.Win.Spread.Model
 Public Class Form6
 
     Private Sub Form6_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Cancelled so the form and its table survive for later lookups; it is only minimised.
+        ' The user's close is cancelled so the form and its table survive for later lookups; it is
+        ' only minimised.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.WindowState = FormWindowState.Minimized
     End Sub

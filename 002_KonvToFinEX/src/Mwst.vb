@@ -213,7 +213,6 @@ Public Class Mwst
             ti.Text = "  " + Titel
             fp.TitleInfo = ti
         Catch ex As Exception
-            cMBox.intErr(1, "", ex)
             cMBox.intErr(1, "CLASS:Mwst.setTitel()", ex)
         End Try
     End Sub

@@ -176,7 +176,12 @@ Public Class ReadEjALL_Pfad
             End If
 
             Dim diDelPfad As New DirectoryInfo(myZielPfad)
-            diDelPfad.Delete(True)
+            Try
+                diDelPfad.Delete(True)
+            Catch ex As Exception
+                myErr.errID = 2 : myErr.errTxt(0) = "Fehler beim Löschen des Datenpfads!"
+                Exit Sub
+            End Try
             cMBox.Info(20, {myZielPfad})
             If diDelPfad.Exists Then
                 myErr.errID = 2 : myErr.errTxt(0) = "Fehler beim Löschen des Datenpfads!"

@@ -48,6 +48,8 @@ Public Class Trace
     End Sub
 
     Private Sub Trace_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Only the user's close is turned into hiding; the program's exit and shutdown close it.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         ' With this code you'll avoid the object getting disposed, cancel the close event and hide the object
         Me.Hide()
         ' Cancelling the close keeps this instance alive, so its list, file target and on/off
@@ -142,7 +144,7 @@ Public Class Trace
         Dim itimeIS As Integer = CInt(DateAndTime.Timer)
         ' Counted from the last ShowXTimeStart; without one, isTime is still 0 and the difference
         ' equals the seconds since midnight.
-        s = s + ", ..jetzt: " & itimeIS & vbTab & "sec: " & itimeIS - isTime
+        s = s + ", ..jetzt: " & itimeIS & vbTab & "sec: " & (itimeIS - isTime + 86400) Mod 86400
 
         With TextBox1
             .Text = .Text + s + vbNewLine
@@ -153,7 +155,7 @@ Public Class Trace
 
     Public Overloads Sub ShowXTimeEnde(ByVal s As String)
         Dim itimeEnde As Integer = CInt(DateAndTime.Timer)
-        s = s + ", ..Ende: " & itimeEnde & vbTab & "sec: " & itimeEnde - isTime
+        s = s + ", ..Ende: " & itimeEnde & vbTab & "sec: " & (itimeEnde - isTime + 86400) Mod 86400
         With TextBox1
             .Text = .Text + s + vbNewLine
         End With

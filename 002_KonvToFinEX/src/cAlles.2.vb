@@ -44,6 +44,8 @@ Public Class EjALL_SucheDaten
         bytes = breader.ReadBytes(laenge)
         breader.Dispose()
         btr.Dispose()
+        ' Without both marker bytes there is no first record.
+        If bytes.Length < 2 Then GoTo weiter
 
         ' The first two bytes of the file are the record markers. The text starts at byte 2.
         p1 = Konv.Int_HEX(bytes(0))

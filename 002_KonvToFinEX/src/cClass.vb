@@ -249,13 +249,13 @@ Public Class cClass
 
         Try
             ' Sheets above index 1 are counted on Form5 and the others on Form2. The count goes
-            ' into column 1 of the row equal to index.
+            ' into column 1 of the overview row equal to index.
             If index > 1 Then
                 Anz = My.Forms.Form5.fs.Sheets(index).NonEmptyRowCount
             Else
                 Anz = My.Forms.Form2.fs.Sheets(index).NonEmptyRowCount
             End If
-            With My.Forms.Form1.fsMwst.ActiveSheet
+            With My.Forms.Form1.fs0.Sheets(0)
                 .SetValue(index, 1, Anz)
             End With
 
@@ -348,7 +348,7 @@ Public Class cClass
         showInfo(txt, False)
     End Sub
     Public Shared Sub showInfo(ByVal txt As String, ByVal bLeer As Boolean)
-        Dim Ferdana As New Font("Ferdana", 9)
+        Static Ferdana As New Font("Ferdana", 9)
 
 
         showText = My.Forms.Form1.ts_Label3
@@ -637,12 +637,12 @@ Public Class cClass
                 AnzeigeBalken.setMaxWert = .NonEmptyRowCount - vonRow
                 AnzeigeBalken.Start()
 
-                ' Stops at the first row whose date is after bisdatum, so column 0 must be in
-                ' ascending order. bisRow tracks the last row within the date range, including
-                ' rows skipped by the program filter.
-                For i = vonRow To .NonEmptyRowCount
+                ' Stops at the first row whose date is after bisdatum (an empty one copies all),
+                ' so column 0 must be in ascending order. bisRow tracks the last row within the
+                ' date range, including rows skipped by the program filter.
+                For i = vonRow To .NonEmptyRowCount - 1
                     aktdatum = .GetValue(i, 0)
-                    If bisdatum < aktdatum Then
+                    If bisDat And bisdatum < aktdatum Then
                         My.Forms.Trace.ShowX("copySheet(), i,vonRow, aktRow, bisdatum, aktdatum", vonRow, i, bisdatum, aktdatum)
                         Exit For
                     Else
@@ -743,7 +743,7 @@ Public Class cClass
                     vPrgArt = .GetValue(aktRow, 1)
                 End If
 
-                If datum2 < .GetValue(aktRow, 0) Then Exit For
+                If gefDatum1 And datum2 < .GetValue(aktRow, 0) Then Exit For
 
                 If vPrgArt >= vonP1 And vPrgArt <= bisP1 Then
                     MyArray = .GetArray(aktRow, 0, 1, 8)

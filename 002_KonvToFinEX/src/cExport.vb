@@ -110,7 +110,7 @@ Public Class cExport
             copyDaten.nachSheet = cECR_REG_Data.sheet
             copyDaten.nachSheetName = cECR_REG_Data.Sheetname
             copyDaten.FileName = cECR_REG_Data.Filename
-            copyDaten.showRow = cECR_REG_Head.showRowAnz
+            copyDaten.showRow = cECR_REG_Data.showRowAnz
             isOK = cClass.exportSheet(Tabellenname)
             showExport(cECR_REG_Data.showRowAnz, isOK)
 
@@ -135,14 +135,16 @@ Public Class cExport
 
         Try
             ' File.Copy does not overwrite, so an existing target raises an exception. It is
-            ' logged and the export goes on.
+            ' logged, and the export goes on only while the target is there.
             IO.File.Copy(vorlage, ziel)
             If Not IO.File.Exists(ziel) Then
                 cMBox.Fehler(52, Datei)
+                isOK = False
                 Return
             End If
         Catch ex As Exception
             isError.internal(1, "cExport.copyAusVorlage(), Datei:" & Datei, ex)
+            isOK = IO.File.Exists(ziel)
         End Try
     End Sub
     Private Shared Sub showExport(ByVal row As Integer, ByVal bOK As Boolean)

@@ -96,6 +96,8 @@ Public Class cLadeEJ__
             ' A missing folder or a non-numeric extension throws and yields 999, which blocks
             ' further backups.
             dateien = IO.Directory.GetFiles(pfad, Filter)
+            ' The numbers have three digits, so the sorted names end with the highest.
+            Array.Sort(dateien)
             cDateien = dateien.Count
             If cDateien = 0 Then
                 id = 0
@@ -136,6 +138,7 @@ Public Class cLadeEJ__
         End Select
 
         MBox.Fehler(Kasse, iFehler.ToString, sFehler)
+        retFehler = True
 
         Return retFehler
 
@@ -219,7 +222,7 @@ Public Class cLadeEJ__
             Try
                 Dim binByte() As Byte = binFile.readBytes(myEJallFile, myBytesSatz1 + 10)
 
-                If binByte.Length = 0 Or IsNothing(binByte) Then
+                If IsNothing(binByte) OrElse binByte.Length = 0 Then
                     myErrID = 4
                     myErrTxt = "Fehler beim Auslesen der Ejall-Datei"
                     Exit Try

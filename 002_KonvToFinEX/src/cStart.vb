@@ -158,7 +158,7 @@ Public Class cStart
         Dim para As String = "/e="
         Dim auswahl As String = ""
         Dim info As String
-        ' Nothing changes unless /e= is given and the user confirms with OK.
+        ' Nothing changes unless /e= is given, the user confirms with OK and the file exists.
         If sonst.ProgParam(para, auswahl) = False Then Exit Sub
         info = "Achtung!" & vbCrLf
         info += "Das Programm soll mit der folgendnen EjALL-Datei starten:" & vbCrLf
@@ -181,6 +181,8 @@ Public Class cStart
                     ' Cancel on the missing-file question ends the program with code 53.
                     undAbbruch(53, "keine EjALL-DAtei gefunden")
                 End If
+                ' OK starts without the EjALL file.
+                Exit Sub
             End If
         Catch ex As Exception
             cMBox.intErr(1, "cStart.setPara_EjALLfile()", ex)

@@ -51,13 +51,13 @@ Public Class cToSheet
                 anzeige.ProgressBarTS = Form1.ts_ProgressBar
                 anzeige.setMaxWert = (.NonEmptyRowCount - vonRow)
                 anzeige.Start()
-                For row = vonRow To .NonEmptyRowCount
+                For row = vonRow To .NonEmptyRowCount - 1
                     '                       liest das Datum
                     Op3 = CType(.GetValue(row, 0), String)      ' akt. Datum
                     ' Dates are compared as strings, so this works only with a date format that
                     ' sorts as text, such as yyyy-MM-dd. The source must be sorted by date,
-                    ' because the first later date ends the copy.
-                    If bisDatum < Op3 Then
+                    ' because the first later date ends the copy. An empty bisDatum copies all.
+                    If CopyP1 And bisDatum < Op3 Then
                         Trace.ShowX("copySheet(), i,vonRow, aktRow, bisdatum, aktdatum", vonRow, row, bisDatum, Op3)
                         Exit For      ' es sind keine Daten bis zum eingegebnen Datum verfgbar
                     End If
@@ -69,9 +69,10 @@ Public Class cToSheet
                     Op2 = IIf(BonSheeet = True, .GetValue(row, 3), .GetValue(row, 2))      ' Batart
 
                     ' Checked before the range filter, so a 92/FE row sets ERCNr for every
-                    ' following copied row even when it is not copied itself.
+                    ' following copied row even when it is not copied itself. Its first field
+                    ' follows the type code.
                     If Op1 = "92" And Op2 = "FE" Then
-                        ERCNr = .GetText(row, 3)
+                        ERCNr = IIf(BonSheeet = True, .GetText(row, 4), .GetText(row, 3))
                         ' kann so sein, muss aber nicht
                     End If
                     ' Compared as text, so oparts need a uniform width, e.g. two digits, for the

@@ -94,10 +94,11 @@ Public Class FormOFD
     End Sub
 
     ''' <summary>
-    ''' Closing is always cancelled and the form only minimises, so the sheets keep their data for
+    ''' The user's close is cancelled and the form only minimises, so the sheets keep their data for
     ''' the next load.
     ''' </summary>
     Private Sub FormOFD_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.WindowState = FormWindowState.Minimized
 
@@ -241,7 +242,7 @@ Public Class FormOFD
 
             .RowCount = 2
 
-            Trace.ShowX(.SheetName, copyDaten.nachSheetIndex, Form5.fs.Sheets.IndexOf(ziel))
+            Trace.ShowX(.SheetName, copyDaten.nachSheetIndex, fs.Sheets.IndexOf(ziel))
         End With
         Dim mBar As New Tools.AnzeigeBalken
         With quelle
@@ -318,7 +319,7 @@ Public Class FormOFD
                         ' setText fills BONTEXT, and the line after it replaces the BON_TYP that
                         ' setBonTyp gave this FF record.
                         Case "73FF"
-                            setText(i, vArr, nArr, "BULLBON")
+                            setText(i, vArr, nArr, "NULLBON")
                             nArr(0, _BON_TYP) = "NULLBON"
                         Case "5107"
                             TaxZeile2(i, vArr, nArr)
@@ -349,7 +350,7 @@ Public Class FormOFD
                         Case "51F1"
                             Continue For
                         Case "51F3"
-
+                            art_51F3(i, vArr, nArr)
                         Case "5207"
                             TaxZeile2(i, vArr, nArr)
                         Case "520C"
@@ -897,7 +898,7 @@ Public Class FormOFD
 
             .RowCount = 2
 
-            Trace.ShowX(.SheetName, copyDaten.nachSheetIndex, Form5.fs.Sheets.IndexOf(ziel))
+            Trace.ShowX(.SheetName, copyDaten.nachSheetIndex, fs.Sheets.IndexOf(ziel))
         End With
         Dim mBar As New Tools.AnzeigeBalken
         With quelle
@@ -935,7 +936,7 @@ Public Class FormOFD
                         dsTyp = vArr(0, 2).ToString
                         ' Read for every in-range record, FF ones included, and copied into Z1 of
                         ' each line row.
-                        bonStatus = vArr(0, 9).ToString
+                        bonStatus = CStr(vArr(0, 9))
                     End If
                 Catch ex As Exception
                     bDaten = False

@@ -3,19 +3,18 @@ Imports PelneLin
 Public Class fromEjALL__
 
     ''' <summary>
-    ''' Shared fields: a new instance resets the error state and replaces the sheet, bar and label
-    ''' for every instance.
+    ''' Each instance keeps its own file, sheet, error state, bar and label.
     ''' </summary>
-    Private Shared datei As String = ""
-    Private Shared sheetF As FarPoint.Win.Spread.SheetView = Nothing
-    Private Shared errID As Integer = 0
-    Private Shared errTxt As String = ""
+    Private datei As String = ""
+    Private sheetF As FarPoint.Win.Spread.SheetView = Nothing
+    Private errID As Integer = 0
+    Private errTxt As String = ""
     Private Shared bFelder As Boolean = False
     Private myAnzSatze As Long = 0
-    Private Shared progressB As New ToolStripProgressBar
-    Private Shared mitLabel As New ToolStripLabel
+    Private progressB As New ToolStripProgressBar
+    Private mitLabel As New ToolStripLabel
 
-    Public Shared Sub retFehler(ByRef err As Integer, ByRef eTxt As String)
+    Public Sub retFehler(ByRef err As Integer, ByRef eTxt As String)
         err = errID
         eTxt = errTxt
     End Sub
@@ -183,13 +182,13 @@ Public Class fromEjALL__
                     merkTxt = Konv.Int_HEX(fiB(pos))
                     dsZeile = 2
                 Else
-                    If fiB(pos) = 9 Then
+                    If fiB(pos) = 9 And dsZeile < anz Then
                         'Neuer Daten-Abschnitt
                         zeile &= " | "
                         dsZeile += 1
                     Else
-                        ' A record holds at most nine fields (daten indexes 2 to 10), so a text
-                        ' byte after a ninth tab throws an uncaught exception.
+                        ' A record holds at most nine fields (daten indexes 2 to 10); tabs after
+                        ' the ninth field stay in its text.
                         daten(0, dsZeile) = daten(0, dsZeile) & Chr(fiB(pos))
                         zeile &= Chr(fiB(pos))
                     End If

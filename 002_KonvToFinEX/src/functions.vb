@@ -45,7 +45,7 @@ Public Class cKonv
     End Function
 
     Public Shared Function HEX_Integer(ByVal hex As String) As Integer
-        Return HEX_Byte(hex)
+        Return Konv.HEXzeichen_Integer(hex)
     End Function
 
     Public Shared Function HEX_Byte(ByVal hex As String) As Byte
@@ -141,7 +141,7 @@ Public Class binFile
         Dim r As BinaryReader = New BinaryReader(fs)
 
         Try
-            fs.Position = 0
+            fs.Position = pos
             ' Returns fewer than max bytes when the file is shorter, and an empty array for an
             ' empty file.
             daten = r.ReadBytes(max)
