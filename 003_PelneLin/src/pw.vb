@@ -74,7 +74,6 @@ Public Class pw
 			If falschIst > 3 Then
 				MsgBox("falsches Passwort zu oft ...")
 				Me.Close()
-				Return False
 			End If
 			MsgBox("falsches Passwort")
 			falschIst += 1
