@@ -104,10 +104,8 @@ Public Class Logbuch
             Dim logEintrag As String = ""
             Dim Datum As Date = Now.ToShortDateString
             Dim Zeit As Date = Now.ToShortTimeString
-            Dim pos As Integer = 0
             logEintrag &= Datum & ", "
             logEintrag &= Mid(Zeit, 1, 5) & " | "
-            pos = logEintrag.Length
             ' Example: group 8 and ID 5 give "08, 005 | text".
             logEintrag &= Format(G, "0#") & ", "
             logEintrag &= Format(satz.ID, "00#") & " | "

@@ -1,6 +1,4 @@
 Partial Public Class ZeitMessung
-    Dim t1 As DateTime = Nothing
-    Dim t2 As DateTime = Nothing
     Dim TimeStart As DateTime
     Dim TimeEnde As DateTime
     Dim ts As TimeSpan

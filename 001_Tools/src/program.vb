@@ -8,12 +8,7 @@ Public Class program
         Return ProgParam(param, ret)
     End Function
     Public Shared Function ProgParam(ByVal param As String, ByRef ret As String) As Boolean
-        Dim bRet As Boolean = False
-        Dim pa As New StartParam
-
-        bRet = pa.isVorhanden(param, ret)
-
-        Return bRet
+        Return New StartParam().isVorhanden(param, ret)
     End Function
 
 End Class

@@ -45,9 +45,7 @@ Public Class [Byte]
     ''' Converts the whole array.
     ''' </summary>
     Public Shared Function Bytes_Str(ByRef b() As Byte) As String
-        Dim pos1 As Long = 0
-        Dim anzBytes As Long = b.Count
-        Return Bytes_Str(b, pos1, anzBytes)
+        Return Bytes_Str(b, 0, b.Count)
     End Function
 
 End Class
