@@ -43,7 +43,7 @@ Public Class MBox
     ''' <summary>
     ''' One message record. SheetID and row locate it, and aTxt holds the placeholder texts.
     ''' </summary>
-    Friend Structure satz_
+    Friend Structure MeldeSatz
         Dim SheetID As Integer
         Dim row As Integer
         Dim ButtonID As Integer
@@ -60,17 +60,17 @@ Public Class MBox
     ''' header. Any exception, such as an unloaded sheet or an empty text cell, counts as not
     ''' found.
     ''' </summary>
-    Private Shared Sub holeSatz(ByRef xx As satz_)
+    Private Shared Sub holeSatz(ByRef satz As MeldeSatz)
         ' * hole Meldung 
         Try
-            Dim zz As SheetView = sheet(xx.SheetID)
-            xx.ButtonID = zz.GetValue(xx.row, 0)
-            xx.DefaultID = zz.GetValue(xx.row, 1)
-            xx.txt = zz.GetValue(xx.row, 2)
-            xx.Header = Konv.Objekt_Text(zz.GetValue(xx.row, 3), "Meldung")
-            xx.isFound = xx.txt.Length > 0
+            Dim sh As SheetView = sheet(satz.SheetID)
+            satz.ButtonID = sh.GetValue(satz.row, 0)
+            satz.DefaultID = sh.GetValue(satz.row, 1)
+            satz.txt = sh.GetValue(satz.row, 2)
+            satz.Header = Konv.Objekt_Text(sh.GetValue(satz.row, 3), "Meldung")
+            satz.isFound = satz.txt.Length > 0
         Catch ex As Exception
-            xx.isFound = False
+            satz.isFound = False
         End Try
     End Sub
     ''' <summary>
@@ -88,193 +88,191 @@ Public Class MBox
     ''' error. The id is the row on that sheet.
     ''' </summary>
     Public Shared Sub Info(ByVal id As Integer)
-        Call Melde(New satz_ With {.SheetID = 0, .row = id})
+        Call Melde(New MeldeSatz With {.SheetID = 0, .row = id})
     End Sub
     ''' <summary>
     ''' Up to three texts fill the placeholders {1} to {3}.
     ''' </summary>
     Public Shared Sub Info(ByVal id As Integer, ByVal txt0 As String)
-        Dim xx As New satz_
-        xx.SheetID = 0
-        xx.row = id
-        ReDim xx.aTxt(0)
-        xx.aTxt(0) = txt0
-        Call Melde(xx)
+        Dim satz As New MeldeSatz
+        satz.SheetID = 0
+        satz.row = id
+        ReDim satz.aTxt(0)
+        satz.aTxt(0) = txt0
+        Call Melde(satz)
     End Sub
     Public Shared Sub Info(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 0
-        xx.row = id
+        satz.SheetID = 0
+        satz.row = id
 
-        ReDim xx.aTxt(1)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
+        ReDim satz.aTxt(1)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
 
-        Call Melde(xx)
+        Call Melde(satz)
     End Sub
     Public Shared Sub Info(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String, ByVal txt2 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 0
-        xx.row = id
-        ReDim xx.aTxt(2)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
-        xx.aTxt(2) = txt2
+        satz.SheetID = 0
+        satz.row = id
+        ReDim satz.aTxt(2)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
+        satz.aTxt(2) = txt2
 
-        Call Melde(xx)
+        Call Melde(satz)
     End Sub
     Public Shared Sub Frage(ByVal id As Integer)
-        Call Melde(New satz_ With {.SheetID = 1, .row = id})
+        Call Melde(New MeldeSatz With {.SheetID = 1, .row = id})
     End Sub
     Public Shared Sub Frage(ByVal id As Integer, ByVal txt0 As String)
-        Dim xx As New satz_
-        xx.SheetID = 1
-        xx.row = id
-        ReDim xx.aTxt(0)
-        xx.aTxt(0) = txt0
-        Call Melde(xx)
+        Dim satz As New MeldeSatz
+        satz.SheetID = 1
+        satz.row = id
+        ReDim satz.aTxt(0)
+        satz.aTxt(0) = txt0
+        Call Melde(satz)
     End Sub
     Public Shared Sub Frage(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 1
-        xx.row = id
+        satz.SheetID = 1
+        satz.row = id
 
-        ReDim xx.aTxt(1)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
+        ReDim satz.aTxt(1)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
 
-        Call Melde(xx)
+        Call Melde(satz)
     End Sub
     Public Shared Sub Frage(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String, ByVal txt2 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 1
-        xx.row = id
-        ReDim xx.aTxt(2)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
-        xx.aTxt(2) = txt2
-        Call Melde(xx)
+        satz.SheetID = 1
+        satz.row = id
+        ReDim satz.aTxt(2)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
+        satz.aTxt(2) = txt2
+        Call Melde(satz)
     End Sub
     Public Shared Sub Warnung(ByVal id As Integer)
-        Call Melde(New satz_ With {.SheetID = 2, .row = id})
+        Call Melde(New MeldeSatz With {.SheetID = 2, .row = id})
     End Sub
     Public Shared Sub Warnung(ByVal id As Integer, ByVal txt0 As String)
-        Dim xx As New satz_
-        xx.SheetID = 2
-        xx.row = id
-        ReDim xx.aTxt(0)
-        xx.aTxt(0) = txt0
-        Call Melde(xx)
+        Dim satz As New MeldeSatz
+        satz.SheetID = 2
+        satz.row = id
+        ReDim satz.aTxt(0)
+        satz.aTxt(0) = txt0
+        Call Melde(satz)
     End Sub
     Public Shared Sub Warnung(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 2
-        xx.row = id
+        satz.SheetID = 2
+        satz.row = id
 
-        ReDim xx.aTxt(1)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
+        ReDim satz.aTxt(1)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
 
-        Call Melde(xx)
+        Call Melde(satz)
     End Sub
     Public Shared Sub Warnung(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String, ByVal txt2 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 2
-        xx.row = id
-        ReDim xx.aTxt(2)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
-        xx.aTxt(2) = txt2
-        Call Melde(xx)
+        satz.SheetID = 2
+        satz.row = id
+        ReDim satz.aTxt(2)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
+        satz.aTxt(2) = txt2
+        Call Melde(satz)
     End Sub
     Public Shared Sub Fehler(ByVal id As Integer)
-        Call Melde(New satz_ With {.SheetID = 3, .row = id})
+        Call Melde(New MeldeSatz With {.SheetID = 3, .row = id})
     End Sub
     Public Shared Sub Fehler(ByVal id As Integer, ByVal txt0 As String)
-        Dim xx As New satz_
-        xx.SheetID = 3
-        xx.row = id
-        ReDim xx.aTxt(0)
-        xx.aTxt(0) = txt0
-        Call Melde(xx)
+        Dim satz As New MeldeSatz
+        satz.SheetID = 3
+        satz.row = id
+        ReDim satz.aTxt(0)
+        satz.aTxt(0) = txt0
+        Call Melde(satz)
     End Sub
     Public Shared Sub Fehler(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 3
-        xx.row = id
-        ReDim xx.aTxt(1)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
+        satz.SheetID = 3
+        satz.row = id
+        ReDim satz.aTxt(1)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
 
-        Call Melde(xx)
+        Call Melde(satz)
     End Sub
     Public Shared Sub Fehler(ByVal id As Integer, ByVal txt0 As String, ByVal txt1 As String, ByVal txt2 As String)
-        Dim xx As New satz_
+        Dim satz As New MeldeSatz
 
-        xx.SheetID = 3
-        xx.row = id
-        ReDim xx.aTxt(2)
-        xx.aTxt(0) = txt0
-        xx.aTxt(1) = txt1
-        xx.aTxt(2) = txt2
-        Call Melde(xx)
+        satz.SheetID = 3
+        satz.row = id
+        ReDim satz.aTxt(2)
+        satz.aTxt(0) = txt0
+        satz.aTxt(1) = txt1
+        satz.aTxt(2) = txt2
+        Call Melde(satz)
     End Sub
 
 
     ''' <summary>
     ''' The record is passed ByVal, so lookups and header changes never reach the caller.
     ''' </summary>
-    Private Shared Sub Melde(ByVal xx As satz_)
+    Private Shared Sub Melde(ByVal satz As MeldeSatz)
         Dim iButtons As MessageBoxButtons = Nothing
-        Dim iDays As MessageBoxDefaultButton = Nothing
+        Dim iDefault As MessageBoxDefaultButton = Nothing
         Dim iIcons As MessageBoxIcon = Nothing
         Dim iHeader As String = ""
         Dim sTxt As String = ""
-        Dim ssTxt As String = ""
-        Dim ex As New System.Exception
 
 
-        xx.Header = ""
-        Call holeSatz(xx)
+        satz.Header = ""
+        Call holeSatz(satz)
         Try
-            If xx.isFound = False Then
-                Call MsgNotFound(xx)
+            If satz.isFound = False Then
+                Call MsgNotFound(satz)
                 Exit Sub
             End If
 
-            iIcons = setIcon(xx)
-            iHeader = setHead(xx)
-            iButtons = setButton(xx)
-            iDays = setDefault(xx)
-            sTxt = setText(xx)
-        Catch ex
-            Call MsgNotFound(xx)
+            iIcons = setIcon(satz)
+            iHeader = setHead(satz)
+            iButtons = setButton(satz)
+            iDefault = setDefault(satz)
+            sTxt = setText(satz)
+        Catch ex As Exception
+            Call MsgNotFound(satz)
             Exit Sub
         End Try
 
-        retCode = MessageBox.Show(sTxt, iHeader, iButtons, iIcons, iDays)
+        retCode = MessageBox.Show(sTxt, iHeader, iButtons, iIcons, iDefault)
 
     End Sub
 
     ''' <summary>
     ''' With a header cell the title reads e.g. "Speichern   (W-12)"; without one it reads
-    ''' "Warnung-12". The result is also written back into xx.Header.
+    ''' "Warnung-12". The result is also written back into satz.Header.
     ''' </summary>
-    Private Shared Function setHead(ByRef xx As satz_) As String
+    Private Shared Function setHead(ByRef satz As MeldeSatz) As String
         Dim ret As String = "Fehler in Header"
         Try
-            If xx.Header.Length > 0 Then
-                ret = xx.Header & retHeadNr(xx.SheetID, xx.row)
+            If satz.Header.Length > 0 Then
+                ret = satz.Header & retHeadNr(satz.SheetID, satz.row)
                 GoTo EndFunktion
             End If
-            Select Case xx.SheetID
+            Select Case satz.SheetID
                 Case 0
                     ret = "Info-"
                 Case 1
@@ -288,13 +286,13 @@ Public Class MBox
                 Case Else
                     ret = "( ?? ) #"
             End Select
-            ret &= xx.row.ToString
+            ret &= satz.row.ToString
 
         Catch ex As Exception
             Call isError.internal(0, "MBox.setHead()", ex)
         End Try
 EndFunktion:
-        xx.Header = ret
+        satz.Header = ret
         Return ret
 
 
@@ -321,17 +319,17 @@ EndFunktion:
     ''' take aTxt(0), (1), (2). {T} becomes a tab. Example: "Datei {1}|fehlt" with "a.txt" gives
     ''' "Datei a.txt", three spaces, a line break, then "fehlt".
     ''' </summary>
-    Private Shared Function setText(ByRef xx As satz_) As String
-        Dim ret As String = xx.txt
+    Private Shared Function setText(ByRef satz As MeldeSatz) As String
+        Dim ret As String = satz.txt
         Dim idx As Integer = 0
 
-        ret = Replace(xx.txt, "| ", "   " & vbNewLine)
+        ret = Replace(satz.txt, "| ", "   " & vbNewLine)
         ret = Replace(ret, "|", "   " & vbNewLine)
         Try
             ' Without extra texts aTxt is Nothing, so GetUpperBound throws and the catch
             ' leaves any {n} markers in the text unchanged.
-            For idx = 0 To xx.aTxt.GetUpperBound(0)
-                ret = ret.Replace("{" & (idx + 1).ToString & "}", xx.aTxt(idx))
+            For idx = 0 To satz.aTxt.GetUpperBound(0)
+                ret = ret.Replace("{" & (idx + 1).ToString & "}", satz.aTxt(idx))
             Next
         Catch ex As Exception
 
@@ -354,15 +352,15 @@ EndFunktion:
         Return iIcons
     End Function
 
-    Private Shared Function setIcon(ByRef xx As satz_) As MessageBoxIcon
-        Return setIcon(xx.SheetID)
+    Private Shared Function setIcon(ByRef satz As MeldeSatz) As MessageBoxIcon
+        Return setIcon(satz.SheetID)
     End Function
 
     ''' <summary>
     ''' A default-button value outside 1 to 3 falls back to the first button.
     ''' </summary>
-    Private Shared Function setDefault(ByRef xx As satz_) As MessageBoxDefaultButton
-        Dim id As Integer = xx.DefaultID
+    Private Shared Function setDefault(ByRef satz As MeldeSatz) As MessageBoxDefaultButton
+        Dim id As Integer = satz.DefaultID
         Dim ret As MessageBoxDefaultButton = Nothing
         If id < 1 Or id > 3 Then id = 1
 
@@ -380,8 +378,8 @@ EndFunktion:
     ''' Button codes 1 to 6 from column 0. Any other value, including an empty cell read as 0,
     ''' shows a notice and falls back to OK/Cancel.
     ''' </summary>
-    Private Shared Function setButton(ByRef xx As satz_) As MessageBoxButtons
-        Dim id As Integer = xx.ButtonID
+    Private Shared Function setButton(ByRef satz As MeldeSatz) As MessageBoxButtons
+        Dim id As Integer = satz.ButtonID
         Dim ret As MessageBoxButtons = Nothing
 
         Select Case id
@@ -398,11 +396,11 @@ EndFunktion:
         End Select
         Return ret
     End Function
-    Private Shared Sub ShowNotFound(ByRef xx As satz_, ex As Exception)
+    Private Shared Sub ShowNotFound(ByRef satz As MeldeSatz, ex As Exception)
         Dim dTxt As String = ""
-        dTxt &= "Die " & xx.Header & " wurde nicht in der Melde-Tabelle gefunden! "
+        dTxt &= "Die " & satz.Header & " wurde nicht in der Melde-Tabelle gefunden! "
         dTxt &= vbNewLine
-        dTxt &= "Die Meldung #" & xx.row.ToString & " kann nicht angezeigt werden."
+        dTxt &= "Die Meldung #" & satz.row.ToString & " kann nicht angezeigt werden."
         MessageBox.Show(dTxt, "Interner Fehler(_)",
                         MessageBoxButtons.OKCancel,
                         MessageBoxIcon.Error)
@@ -413,30 +411,30 @@ EndFunktion:
     ''' so setButton does not show its wrong-button notice. Header "?" makes setHead return e.g.
     ''' "?   (W-12)", and the "? " removal below leaves "  (W-12)".
     ''' </summary>
-    Private Shared Sub MsgNotFound(ByRef xx As satz_)
-        xx.ButtonID = 2
-        xx.DefaultID = 1
-        xx.Header = "?"
+    Private Shared Sub MsgNotFound(ByRef satz As MeldeSatz)
+        satz.ButtonID = 2
+        satz.DefaultID = 1
+        satz.Header = "?"
         Try
-            Dim iDays As MessageBoxDefaultButton = setDefault(xx)
-            Dim iButtons As MessageBoxButtons = setButton(xx)
+            Dim iDefault As MessageBoxDefaultButton = setDefault(satz)
+            Dim iButtons As MessageBoxButtons = setButton(satz)
             ' 99 matches no sheet and falls through to the Error icon.
             Dim iIcons As MessageBoxIcon = setIcon(99)
-            Dim iHeader As String = setHead(xx)
+            Dim iHeader As String = setHead(satz)
             Dim dTxt As String
 
             dTxt = vbNewLine
             dTxt &= "  Für diese Meldung < " & Replace(iHeader, "? ", "") & "  > wurde kein Text gefunden .." & vbNewLine & vbNewLine
             Try
-                For i As Integer = 0 To xx.aTxt.GetUpperBound(0)
-                    dTxt &= "  Eintrag " & (i + 1).ToString & " .." & xx.aTxt(i) & vbNewLine
+                For i As Integer = 0 To satz.aTxt.GetUpperBound(0)
+                    dTxt &= "  Eintrag " & (i + 1).ToString & " .." & satz.aTxt(i) & vbNewLine
 
                 Next
             Catch ex As Exception
 
             End Try
 
-            retCode = MessageBox.Show(dTxt, iHeader, iButtons, iIcons, iDays)
+            retCode = MessageBox.Show(dTxt, iHeader, iButtons, iIcons, iDefault)
         Catch ex As Exception
             Call isError.internal(0, "PelneLin.MBox.MsgNotFound(), Absturz bei Anzeige", ex)
         End Try
