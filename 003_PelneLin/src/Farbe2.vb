@@ -94,7 +94,6 @@ Public Class Farbe2
             End Try
 
             ' Rohdackeln werden aufgebrochen und auf wertvolle Infos geprueft
-            Dim bez As String = "", av As String = ""
             id = 0
             c = Nothing
             Try
@@ -216,7 +215,6 @@ weiter:
 
     Private Shared Sub OS_bestimmen()
 
-        Dim OS_W7 As String = Pfade.progPfad.Vorlage
         Dim OS_Large As String = System.Environment.OSVersion.Version.ToString
         ' The major version is read. For example, "6.1.7601.65536" gives 6 and the Vista/7 file.
         Dim OS_Small As Int32 = CInt(Split(OS_Large, ".")(0))
@@ -238,8 +236,6 @@ weiter:
         Dim auswahlFarben_Up() As Color
         Dim auswahlFarben_Down() As Color
         Dim auswahlFarben_DownF() As Color
-
-        Dim URI As String = "1"
 
         ' Fenster-Hintergruende
         auswahlFarben_BC1 = {Color.Tan, Color.Tan, Color.Tan}
@@ -286,11 +282,6 @@ weiter:
         Dim auswahlFarben_Clicked() As Color
         Dim auswahlFarben_disabled() As Color
 
-        Dim red As Color
-        Dim URI As String = "0"
-
-        red = Nothing
-
         ' Farben zum direkten Einordnen
         Dim cLig As Color = Color.FromArgb(255, 211, 241, 241)
 
@@ -335,8 +326,6 @@ weiter:
         Dim auswahlFarben_err() As Color
         Dim auswahlFarben_disabled() As Color
 
-        Dim red As Color = Nothing
-        Dim i As Int32 = 0
 
         ' DatenBox
         auswahlFarben_DataBox = {Color.Transparent, Color.Transparent, Color.Transparent}

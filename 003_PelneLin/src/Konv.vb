@@ -298,7 +298,6 @@ Public Class Konv
     ''' </summary>
     Public Shared Function Objekt_Int(ByVal s As Object, ByVal def As Integer) As Integer
         Dim ret As Integer = def
-        Dim txt As String = ""
 
         Try
             If s.ToString() = "" Then
@@ -306,14 +305,12 @@ Public Class Konv
                 ret = CInt(s)
             End If
         Catch ex As Exception
-            txt = ex.Message
         End Try
         Return ret
     End Function
 
     Public Shared Function Objekt_Byte(ByVal s As Object, ByVal def As Byte) As Byte
         Dim ret As Byte = def
-        Dim txt As String = ""
 
         Try
             If s.ToString() = "" Then
@@ -321,7 +318,6 @@ Public Class Konv
                 ret = CByte(s)
             End If
         Catch ex As Exception
-            txt = ex.Message
         End Try
         Return ret
     End Function

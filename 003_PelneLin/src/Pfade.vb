@@ -670,7 +670,6 @@ Try1:
         Dim runOK As Boolean = False
         Dim pfad = progPfad.Kassen
         Dim tmpStr As String = ""
-        runOK = False
 
         Dim di As IO.DirectoryInfo
         Dim iNr As Integer = 0
@@ -737,7 +736,6 @@ TryExit:
         Dim runOK As Boolean = False
         err = 0
         eTxt = ""
-        Dim ex As Exception
         Dim DatenPfadAktuell As String
 
         ' aktuelle Kasse, Name und Pfade setzen
@@ -796,7 +794,7 @@ TryExit:
             err = 9
             IO.Directory.CreateDirectory(aktKasse.pfadBackup)
 
-        Catch ex
+        Catch ex As Exception
             eTxt = "Beim Anlegen der Datenpfade ist ein Fehler aufgetreten." & vbNewLine _
                  & "(" & ex.Message & ")"
             GoTo tryExit

@@ -24,7 +24,6 @@ Public Class fsTools
     ''' </summary>
     Public Shared Sub setScrollBarVertical(ByRef spread As FarPoint.Win.Spread.FpSpread)
         Dim sButtons As FarPoint.Win.Spread.ScrollBarButtons
-        sButtons = 0
         sButtons = (FarPoint.Win.Spread.ScrollBarButtons.SmallDecrement Or FarPoint.Win.Spread.ScrollBarButtons.SmallIncrement Or FarPoint.Win.Spread.ScrollBarButtons.BigIncrement Or FarPoint.Win.Spread.ScrollBarButtons.BigDecrement)
         CType(spread.VerticalScrollBar, FpScrollBar).Buttons = sButtons
     End Sub
@@ -39,11 +38,8 @@ Public Class fsTools
 #End Region
 #Region "laden/Speichern XML"
     Public Shared Function ladeXML(ByVal xFile As String, ByRef fs As FarPoint.Win.Spread.FpSpread) As Boolean
-        Dim success As Boolean = False
-        Dim isMelden As Boolean = False
         Dim ret As String = ""
-        success = ladeXML(xFile, fs, isMelden, ret)
-        Return success
+        Return ladeXML(xFile, fs, False, ret)
     End Function
     ''' <summary>
     ''' Txt is written only when Open throws. If Open returns False, the message shows whatever the
@@ -51,12 +47,10 @@ Public Class fsTools
     ''' </summary>
     Public Shared Function ladeXML(ByVal xFile As String, ByRef fs As FarPoint.Win.Spread.FpSpread, ByVal bMelde As Boolean, ByRef Txt As String) As Boolean
         Dim success As Boolean = False
-        Dim ret As String = ""
         Try
             success = fs.Open(xFile)
         Catch ex As Exception
             success = False
-            ret = ex.Message
             Txt = ex.Message
         End Try
         ' The two-argument overload passes bMelde = False, so it reports failure only through the
@@ -73,12 +67,10 @@ Public Class fsTools
     ''' </summary>
     Public Shared Function ladeXML_Daten(ByVal xFile As String, ByVal fs As FarPoint.Win.Spread.FpSpread, ByVal bMelde As Boolean, ByRef Txt As String) As Boolean
         Dim success As Boolean = False
-        Dim ret As String = ""
         Try
             success = fs.Open(xFile)
         Catch ex As Exception
             success = False
-            ret = ex.Message
             Txt = ex.Message
         End Try
         If (Not success And bMelde) Then
@@ -90,14 +82,11 @@ Public Class fsTools
     End Function
     Public Shared Function saveXML(ByVal xFile As String, ByVal fs As FarPoint.Win.Spread.FpSpread) As Boolean
         Dim success As Boolean = False
-        Dim ret As String = ""
         ' An exception returns False at once without a message box; only a False result from Save
         ' is shown.
         Try
             success = fs.Save(xFile, False)
         Catch ex As Exception
-            success = False
-            ret = ex.Message
             Return False
         End Try
         If Not success Then
@@ -124,14 +113,11 @@ Public Class fsTools
         Return ret
     End Function
     Public Shared Function saveXML_Daten(ByVal xFile As String, ByRef fs As FarPoint.Win.Spread.SheetView) As Boolean
-        Dim succ As Boolean = saveXML_Daten(xFile, fs, False)
-        Return succ
+        Return saveXML_Daten(xFile, fs, False)
     End Function
     Public Shared Function saveXML_Daten(ByVal xFile As String, ByRef sheet As FarPoint.Win.Spread.SheetView, ByVal bShow As Boolean) As Boolean
         Dim succ As Boolean = False
-        Dim ret As String = ""
         Dim schemaName As String = ""
-        Dim lAntwort As Integer = 0
         ' ------------ Schemadatei
         schemaName = retSchemaFile(xFile)
         ' The schema file is written next to the XML under the name from retSchemaFile.
@@ -140,8 +126,6 @@ Public Class fsTools
             'SaveXml(xFile = Die XML-Datei, die erstellt werden soll , schemaFile?? = Die OPTIONALE Schemadatei , welche von der XML-Datei abgeleitet wird")
         Catch ex As Exception
             ' An exception returns False without a message, even when bShow is True.
-            succ = False
-            ret = ex.Message
             Return False
         End Try
         If (bShow And Not succ) Then

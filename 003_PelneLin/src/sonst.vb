@@ -22,12 +22,7 @@ Public Class sonst
     ''' <param name="ret">Wert des Parameters, falls vorhanden.</param>
     ''' <returns>True oder False.</returns>
     Public Shared Function ProgParam(ByVal param As String, ByRef ret As String) As Boolean
-        Dim rVal As Boolean = False
-        Dim sett As New StartParam()
-
-        rVal = sett.isVorhanden(param, ret)
-
-        Return rVal
+        Return New StartParam().isVorhanden(param, ret)
     End Function
 
     ''' <summary>

@@ -103,8 +103,6 @@ Public Class unZip
     ''' this instance saw.
     ''' </summary>
     Public Function exec(ByRef err As Integer) As Boolean
-        Dim str As String
-        Dim ret As String = "sevZip40.dll"
         If sZipFile_ = "" Then
             errID_ = 5
             Return Nothing
