@@ -15,7 +15,6 @@ Public Class StartParam
         Dim ret As Boolean = False
         Dim txt As String = ""
 
-        Dim b_isrvar As Boolean = param.EndsWith("=")
         param = param.ToUpper
 
         For Each s As String In args
