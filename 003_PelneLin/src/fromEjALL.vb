@@ -130,7 +130,6 @@ Public Class fromEjALL
         Dim anzFelder As Integer = 10
         Dim i As Integer = 0
         Dim tag As String
-        Dim p As String
         Dim datei_ As String = datei
         Dim bErkennung As Boolean
         Dim r As String
