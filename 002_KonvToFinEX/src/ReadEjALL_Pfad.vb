@@ -164,7 +164,6 @@ Public Class ReadEjALL_Pfad
         End Property
 
         Public Sub DeleteZielPfad()
-            Dim deltePfad As Boolean = False
             If myErr.errID > 0 Then Exit Sub
             If Not Directory.Exists(myZielPfad) Then Exit Sub
 
@@ -212,10 +211,7 @@ Public Class ReadEjALL_Pfad
         End Sub
 
         Public Sub Exec()
-            Dim tempdoppelt As Boolean = False
 
-            Dim dirPfad As DirectoryInfo = Nothing
-            Dim VonEjList As New List(Of ReadEjALL_Pfad.ohneBox.EjALL_Satz1)
 
             If myErr.errID > 0 Then Exit Sub
             Dim i As Integer = 0

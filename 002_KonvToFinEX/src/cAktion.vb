@@ -248,10 +248,8 @@ Public Class cAktion
     Public Shared Function makeBackup() As Boolean
         ' Backup durchführen: existieren die Pfade, Name von letzter EjAll-Datei, Nummerierung, ....
         Dim ok As Boolean = False
-        Dim aktPfad_EjALL As String = cProg.Kasse.Pfad.EjALL
         Dim aktPfad_Backup As String = cProg.Kasse.Pfad.Backup
         Dim aktFilter As String = "EjAll.*"
-        Dim backupDateiName As String
         Dim aktDatei As String = cProg.Kasse.aktEjALL_File
         Dim aktNeuDatei As String = ""
         Dim letzteID As Integer = 0
@@ -362,11 +360,9 @@ Public Class cAktion
     Public Shared Sub EinLesen_oBox(ByVal mySheet As SheetView)
         Dim ok As Boolean = False
         Dim retB As Boolean
-        Dim mySatz As cEjALL.SheetInfo_Struc
         Dim essen_Die_Hunde_von_Vivaldi() As cEjALL.InhaltSatz1 = Nothing
 
         Dim EjALLMuster As String = cProg.Kasse.EjALLMuster
-        Dim EjAll_ZielPfad As String = cProg.Kasse.Pfad.EjALL
 
         isEinlesen_OK = False
         cAktion.setAktKassenPfad(cProg.Kasse.aktSNR)

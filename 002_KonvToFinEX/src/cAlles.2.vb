@@ -32,10 +32,7 @@ Public Class EjALL_SucheDaten
 
         Dim breader As System.IO.BinaryReader
 
-        Dim lng As Integer = 0
-        Dim wert As Integer = 0
         Dim i As Integer = 0
-        Dim sdata As String = ""
 
         Dim btr As System.IO.FileStream = New System.IO.FileStream(datei, IO.FileMode.Open, IO.FileAccess.Read)
         breader = New System.IO.BinaryReader(btr)
@@ -104,7 +101,6 @@ weiter:
         Dim gefunden() As Byte = Nothing
         Dim SucheLaenge As Integer = 0
 
-        Dim SuchDat As Byte = 0
 
         TrennByteStart = Read_AnzByte - 1
         Such_AnzByte = (Read_AnzByte - 3)

@@ -41,9 +41,6 @@ Public Class cClass
 
     Private Shared Function fillSheet_VollHalbOhne__(ByRef sheet As FarPoint.Win.Spread.SheetView) As Boolean
         fillSheet_VollHalbOhne__ = False
-        Dim MwstTable(0, 1) As Object
-        Dim nkTable(0, 1) As Object
-        Dim comment(0, 1) As Object
 
         MsgBox("Mwst; Definitionen voll/Halb/Ohne nicht mehr benötigt !!??")
         Return True
@@ -375,8 +372,6 @@ Public Class cClass
         Dim i As Long = 0
         Dim anz As Long = 0
 
-        Dim ausgangsDatum As String = "FF"
-        Dim endDatum As String = "01"
         Dim r3AsLong As Long = 0
 
         My.Forms.Trace.ShowX("suche.. datum, sheet", datum, sheet.SheetName, nachUnten)

@@ -19,7 +19,6 @@ Public Class cLadeEJ__
     Public Shared Function makeBackup__() As Boolean
 
         Dim retOK As Boolean = False
-        Dim ecrPfad As String = cDaten.Pfad.BoxIDPfad
         Dim backPfad As String = cDaten.Pfad.BackupPfad
         Dim fi As IO.FileInfo
         Dim eName = "EjAll.*"

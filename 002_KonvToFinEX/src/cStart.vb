@@ -73,7 +73,6 @@ Public Class cStart
         '                        Einschaltung wird der Parameter /mwst=1 vorgesehen,
         '                        oder kein Parameter im BAT-File
         Dim para As String = "/test=true"
-        Dim sonst0 As Byte = 0
         Dim inh As String = ""
         ' Must run before setPara_TraceModus, which only reacts to /trace once TestModus is set.
         setPara_TestModus()           ' Testmodus ?
@@ -266,7 +265,6 @@ Public Class cStart
         Dim modell As String = ""
         If sonst.ProgParam(para, modell) = False Then Exit Sub
         Dim m As List(Of cEjALL.ModellStruktur) = cEjALL.setModellWahl()             ' gibt modellStruktur zurück
-        Dim ms As cEjALL.ModellStruktur = Nothing
         Dim FoundID As Boolean = False
         Dim index As Integer = 0
         For index = 0 To m.Count - 1
@@ -469,13 +467,9 @@ Public Class cStart
 
         Dim Liste As New List(Of cEjALL.ModellStruktur)
         Dim datei As String = prog.Datei.KassenID
-        Dim mess As Boolean = False
         Dim errorNo As Integer = 0
-        Dim errorInfo As String = ""
         Dim ich As String
-        Dim errLine As String = ""
         Dim errWert As Integer = 0
-        Dim errX As Integer = 0
         Dim errY As String = ""
         Dim lines As String()
         Dim felder As String()
@@ -546,7 +540,6 @@ Public Class cStart
     Public Shared Function DatenZeilen(ByRef line() As String) As Integer
         ' kommentar-Zeilen und Leerzeilen dürfen nicht mitgezählt werden
         ' dh ohne die kann nur sinniger Wert zurückgegeben werden 
-        Dim anz As Integer = 0
         Dim RtCode As Integer = 0
         RtCode = 5          ' vorläufig auskommentieren
         Return RtCode

@@ -16,7 +16,6 @@ Public Class formMwst
         Dim sv_Kopf As FarPoint.Win.Spread.SheetView = Form1.fsMwst.Sheets(0)
         Dim MwstNummer As String = "?"
         Dim MwstIdx As Integer = 0
-        Dim MwstForm As Long = 0
 
         Try
             MwstNummer = If(rb_MwstIncl.Checked, rb_MwstIncl.Text, rb_MwstExcl.Text)

@@ -22,7 +22,6 @@ Public Class fsTools
                                     ByVal sheetID As Integer, ByVal bShowOK As Boolean, ByVal bShowERR As Boolean) As Boolean
 
         Dim ret As Boolean = True
-        Dim strng As String = ""
 
         Try
             ' The old file is removed first, so a stale PDF cannot count as success. Failure to

@@ -99,7 +99,6 @@ Public Class cKonv
 
         Public Function ECR_PC_Str(ByVal txt As String) As String
 
-            Dim ret As String = ""
             Dim i As Integer = 0
 
             ' Null or empty input is returned unchanged.
