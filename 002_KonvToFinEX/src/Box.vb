@@ -56,7 +56,7 @@ Class Box
     ''' <remarks>Die Funktion entfernt auch das Pipe- Zeichen und ersetzt es durch einen Zeilenumbruch </remarks>
     Friend Function retText() As String
         Dim Text As String = myDaten.Text
-        Dim para As String() = CType(myDaten.Para, String())
+        Dim para As String() = myDaten.Para
         Dim i As Integer = 0
         Try
             ' The pipe is replaced before the tab markers and before the parameters, so every line
@@ -70,7 +70,7 @@ Class Box
                 For i = 0 To para.Count - 1
                     ' Placeholders are 1-based, so {1} takes para(0). A Nothing element throws
                     ' here, and the text is then returned only partly replaced.
-                    Text = Text.Replace("{" & (i + 1).ToString & "}", CType(para(i), String).ToString)
+                    Text = Text.Replace("{" & (i + 1).ToString & "}", para(i).ToString)
                 Next
             End If
         Catch ex As Exception

@@ -143,12 +143,12 @@ Public Class Form1
             copyDaten.bisDatum = DatumFilter.Datum2
             copyDaten.vonP1 = b(2)
             copyDaten.bisP1 = b(3)
-            copyDaten.BonSheeet = (i = cECR_Bon.SheetID)
+            copyDaten.BonSheet = (i = cECR_Bon.SheetID)
             copyDaten.showRow = b(4)
             copyDaten.FileName = b(5)
             Dim bDaten As Boolean = False
             Dim bisRow As Long = 0
-            If copyDaten.BonSheeet Then cClass.copyToSheet3(bDaten, bisRow) Else cToSheet.EJ_All(bDaten, bisRow)
+            If copyDaten.BonSheet Then cClass.copyToSheet3(bDaten, bisRow) Else cToSheet.EJ_All(bDaten, bisRow)
             cClass.MaxRows_Liste2(CType(b(0), SheetView), b(4))
         Next
     End Sub

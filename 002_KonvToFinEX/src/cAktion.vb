@@ -360,7 +360,7 @@ Public Class cAktion
     Public Shared Sub EinLesen_oBox(ByVal mySheet As SheetView)
         Dim ok As Boolean = False
         Dim retB As Boolean
-        Dim essen_Die_Hunde_von_Vivaldi() As cEjALL.InhaltSatz1 = Nothing
+        Dim EjALLDateien() As cEjALL.InhaltSatz1 = Nothing
 
         Dim EjALLMuster As String = cProg.Kasse.EjALLMuster
 
@@ -394,13 +394,13 @@ Public Class cAktion
 
         ' SortEjAll fills the array in reading order. The loop below depends on that order for the
         ' first and last date and receipt.
-        retB = ReadEjALL_Pfad.ohneBox.SortEjAll(EjALLMuster, cProg.Kasse.Pfad.EjALL, essen_Die_Hunde_von_Vivaldi)
+        retB = ReadEjALL_Pfad.ohneBox.SortEjAll(EjALLMuster, cProg.Kasse.Pfad.EjALL, EjALLDateien)
         If retB = False Then
             Exit Sub
         End If
 
         ' liste der sortierten Dateien in Debugfenster ausgeben
-        ReadEjALL_Pfad.ohneBox.ListArray(essen_Die_Hunde_von_Vivaldi)
+        ReadEjALL_Pfad.ohneBox.ListArray(EjALLDateien)
 
         cMBox.Frage(4)
         If cMBox.retCode() = DialogResult.Cancel Then
@@ -419,15 +419,15 @@ Public Class cAktion
         ' The first file replaces the sheet contents and each later file is appended. Datum1,
         ' Zeit1 and Bon1 come from the first file, while DatumN, ZeitN and BonN are overwritten
         ' until the last one.
-        For i As Integer = 0 To essen_Die_Hunde_von_Vivaldi.Count - 1
+        For i As Integer = 0 To EjALLDateien.Count - 1
             readEJ = New cEjALL.readToSheet
-            readEJ.EjALLDatei = essen_Die_Hunde_von_Vivaldi(i).FullDateiName
+            readEJ.EjALLDatei = EjALLDateien(i).FullDateiName
             readEJ.Sheet = mySheet
             readEJ.DatenAppend = If(i > 0, True, False)
             readEJ.mitProgressbar = myToolStripProgressBar
             ok = readEJ.Exec()
             If readEJ.retErrID > 0 Then
-                Dim datei_Neu As New System.IO.FileInfo(essen_Die_Hunde_von_Vivaldi(i).FullDateiName)
+                Dim datei_Neu As New System.IO.FileInfo(EjALLDateien(i).FullDateiName)
                 cMBox.Fehler(23, datei_Neu.Name, readEJ.retErrID.ToString(), readEJ.retErrText)
                 Exit Sub
             End If

@@ -10,18 +10,10 @@ Public Class cClass
     Private Shared errHead As String = "KonvToFin.cClass.(alles.vb)."
 
     Public Shared Sub setFormTitel()
-        Dim x As String = ""
-        Dim x1 As String = ""
-        Dim x3 As String = ""
-        Dim Aid As String = ""
-
-        Aid = " v." & My.Settings.setupVersion & ", " & My.Settings.setupDate
-        x = "  < Konvertierung der EjALL-Daten zur Auswertung ..... > , " & Aid
-        x1 = "  < Vorlagen >"
-        x3 = "  < Logbuch des Export-Vorgangs >"
-        My.Forms.Form1.Text = x
-        My.Forms.Form2.Text = x1
-        My.Forms.Form3b.Text = x3
+        Dim Aid As String = " v." & My.Settings.setupVersion & ", " & My.Settings.setupDate
+        My.Forms.Form1.Text = "  < Konvertierung der EjALL-Daten zur Auswertung ..... > , " & Aid
+        My.Forms.Form2.Text = "  < Vorlagen >"
+        My.Forms.Form3b.Text = "  < Logbuch des Export-Vorgangs >"
     End Sub
 
     Private Shared Function retMwstFile() As String
@@ -372,7 +364,6 @@ Public Class cClass
         Dim i As Long = 0
         Dim anz As Long = 0
 
-        Dim r3AsLong As Long = 0
 
         My.Forms.Trace.ShowX("suche.. datum, sheet", datum, sheet.SheetName, nachUnten)
         Try
@@ -387,7 +378,7 @@ Public Class cClass
                     Next i
                 End If
                 If Not nachUnten Then
-                    For i = .NonEmptyRowCount - 1 To r3AsLong Step -1
+                    For i = .NonEmptyRowCount - 1 To 0 Step -1
                         If datum >= .GetValue(i, 0) Then
                             row = i
                             sucheDatumSatz = True
@@ -597,7 +588,7 @@ Public Class cClass
         Dim vonSheet As FarPoint.Win.Spread.SheetView = copyDaten.vonSheet
         Dim nachSheet As FarPoint.Win.Spread.SheetView = copyDaten.nachSheet
         Dim AnzeigeBalken As New Tools.AnzeigeBalken
-        Dim BonSheet As Boolean = copyDaten.BonSheeet
+        Dim BonSheet As Boolean = copyDaten.BonSheet
         Dim datenRow As Integer = 0
         Dim nachsheetname As String = copyDaten.nachSheetName
         Dim vonRow As Integer = copyDaten.vonRow

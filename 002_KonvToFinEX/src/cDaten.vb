@@ -153,7 +153,7 @@ Public Class copyDaten
     Public Shared bisDatum As String = ""
     Public Shared vonP1 As String = ""
     Public Shared bisP1 As String = ""
-    Public Shared BonSheeet As Boolean = False
+    Public Shared BonSheet As Boolean = False
     Public Shared showRow As Integer = 0
     Public Shared FileName As String = ""
 End Class

@@ -468,7 +468,7 @@ Public Class cStart
         Dim Liste As New List(Of cEjALL.ModellStruktur)
         Dim datei As String = prog.Datei.KassenID
         Dim errorNo As Integer = 0
-        Dim ich As String
+        Dim zeile As String
         Dim errWert As Integer = 0
         Dim errY As String = ""
         Dim lines As String()
@@ -491,19 +491,19 @@ Public Class cStart
             errorNo = 4     ' allg BA-Konv
             For Each line As String In lines
                 ZeilenNo += 1
-                ich = line
-                ich = ich.Trim
+                zeile = line
+                zeile = zeile.Trim
                 ' The line was trimmed first, so indented comment lines are skipped too.
-                If Mid(ich, 1, 1) = ";" Then Continue For      ' übergehe Kommentar-Zeile
-                If String.IsNullOrEmpty(ich) Then Continue For ' übergehe leere Zeile
+                If Mid(zeile, 1, 1) = ";" Then Continue For      ' übergehe Kommentar-Zeile
+                If String.IsNullOrEmpty(zeile) Then Continue For ' übergehe leere Zeile
                 errorNo = 20       ' Kassen-Datei Aufteilung der Zeile auf die 3 Felder
                 ' Exactly three fields are required, so a '~' inside the text makes the line
                 ' invalid.
-                felder = Split(ich, "~")
+                felder = Split(zeile, "~")
                 If felder.Count <> 3 Then
                     errorNo = 21    ' Kassen-Datei, Anzahl Felder in der Zeile nicht 3
                     Throw New ApplicationException("Anzahl Felder innerhalb der Zeile sind falsch!" & vbCrLf &
-                    "Inhalt: " & vbTab & vbTab & ich & vbCrLf & "Anzahl Felder: " & vbTab & felder.Count.ToString)
+                    "Inhalt: " & vbTab & vbTab & zeile & vbCrLf & "Anzahl Felder: " & vbTab & felder.Count.ToString)
                 End If
                 errorNo = 22        ' Kassen-Datei, checken der Inhalte auf Korrektheit, wenn ok dann KasseSatz
                 felder(0) = Trim(felder(0))
@@ -518,7 +518,7 @@ Public Class cStart
                 ' "51, 60, ".
                 If errY.Count > 0 Then
                     Throw New ApplicationException("Liste aus Kassen-Datei; Fehler (" & errY & ") in Zeile : " & ZeilenNo.ToString _
-                        & vbCrLf & "ZeilenInhalt : " & vbTab & ich)
+                        & vbCrLf & "ZeilenInhalt : " & vbTab & zeile)
                 End If
                 ' wenn ok wird hier die Kassen-Zeile aufgefüllt
                 Liste.Add(setSatz(felder(2), felder(1), felder(0), errWert))     ' Einzufügen Kasse
@@ -526,7 +526,7 @@ Public Class cStart
                 If errWert > 0 Then
                     errorNo = 23
                     Throw New ApplicationException("Liste aus Kassen-Datei; Fehler (" & errWert.ToString & ") in Zeile : " & ZeilenNo.ToString _
-                        & vbCrLf & "ZeilenInhalt : " & vbTab & ich)
+                        & vbCrLf & "ZeilenInhalt : " & vbTab & zeile)
                 End If
             Next
         Catch ex As Exception

@@ -22,7 +22,7 @@ Public Class cToSheet
         Dim nachSheetName As String = copyDaten.nachSheetName
         Dim vonRow As Integer = copyDaten.vonRow
         Dim bisDatum As String = copyDaten.bisDatum
-        Dim BonSheeet As Boolean = copyDaten.BonSheeet
+        Dim BonSheet As Boolean = copyDaten.BonSheet
         Dim vonP1 As String = copyDaten.vonP1
         Dim bisP1 As String = copyDaten.bisP1
         Dim CopyP1 As Boolean = (bisDatum.Length > 0)
@@ -65,14 +65,14 @@ Public Class cToSheet
                     bisRow = row
                     anzeige.setSatz()
                     '                         bis  isFahrer
-                    Op1 = IIf(BonSheeet = True, .GetValue(row, 2), .GetValue(row, 1))      ' opart von EJ-Sheet, Wert ist, Text (z.B IrText) falsch?
-                    Op2 = IIf(BonSheeet = True, .GetValue(row, 3), .GetValue(row, 2))      ' Batart
+                    Op1 = IIf(BonSheet = True, .GetValue(row, 2), .GetValue(row, 1))      ' opart von EJ-Sheet, Wert ist, Text (z.B IrText) falsch?
+                    Op2 = IIf(BonSheet = True, .GetValue(row, 3), .GetValue(row, 2))      ' Batart
 
                     ' Checked before the range filter, so a 92/FE row sets ERCNr for every
                     ' following copied row even when it is not copied itself. Its first field
                     ' follows the type code.
                     If Op1 = "92" And Op2 = "FE" Then
-                        ERCNr = IIf(BonSheeet = True, .GetText(row, 4), .GetText(row, 3))
+                        ERCNr = IIf(BonSheet = True, .GetText(row, 4), .GetText(row, 3))
                         ' kann so sein, muss aber nicht
                     End If
                     ' Compared as text, so oparts need a uniform width, e.g. two digits, for the
