@@ -22,8 +22,7 @@ Public Class cKonv
     End Function
 
     Public Shared Function Byte_HEX(ByVal b As Byte) As String
-        Dim i As Integer = b
-        Return Int_HEX(i)
+        Return Int_HEX(b)
     End Function
 
     Public Shared Function Bytes_Str(ByRef b() As Byte, ByVal pos1 As Long, ByVal max As Long) As String
