@@ -491,18 +491,15 @@ Public Class cAktion
         Try
             Select Case Feld
                 Case InfoFeld.BoxID
-                    Dim a() As Integer = {3, 1}
-                    CellPosi = a
+                    CellPosi = {3, 1}
                 Case InfoFeld.BoxTyp
                     'gibt es nicht
                 Case InfoFeld.EcrID
-                    Dim a() As Integer = {4, 1}
-                    CellPosi = a
+                    CellPosi = {4, 1}
                 Case InfoFeld.ModellID
                     'gibt es nicht
                 Case InfoFeld.ModellName
-                    Dim a() As Integer = {2, 1}
-                    CellPosi = a
+                    CellPosi = {2, 1}
                 Case Else
                     cMBox.intErr(1, "cAktion.toInfoSheet(), falscher Eintrag!", Nothing)
                     Exit Sub
